@@ -1,0 +1,75 @@
+Module modMain
+
+    <STAThread()>
+    Sub Main()
+        Dim frmMainIn As New frmApplication
+        CheckStartup(frmMainIn)
+        Application.Run(frmMainIn)
+
+    End Sub
+
+    ''' <summary>
+    ''' Any exception here, including a start without a .vta argument, is swallowed, so the form
+    ''' opens without a loaded file and Timer1 stays off.
+    ''' </summary>
+    Public Sub CheckStartup(ByRef myform As frmApplication)
+
+
+        Try
+            'pick up current parameters on startup: 
+            Dim cmd As String
+            Dim strl As Integer
+            Dim strl2 As Integer
+            cmd = Environment.CommandLine.ToString()
+
+            strl = Len(cmd)
+            strl2 = InStr(cmd, ".exe", CompareMethod.Text)
+            ' Starts seven characters after the start of ".exe", skipping the rest of the program
+            ' path.
+            cmd = Mid$(cmd, strl2 + 7, strl)
+            strl2 = InStr(cmd, ".vta", CompareMethod.Text)
+            ' From position 2 with length strl2+2, the text ends on the last letter of ".vta";
+            ' with ".vta" at 10 this keeps characters 2 to 13.
+            cmd = Mid(cmd, 2, strl2 + 2)
+            cmd = Trim(cmd)
+            LoadApplicationData(cmd.ToString)
+            myform.UpdateFormWithApp()
+            myform.UpdateCalculatedData()
+            ' Set after the form updates, so the freshly loaded file counts as unchanged.
+            bApplicationChangesMade = False
+            myform.btnDatabaseStore.Enabled = False
+            myform.ToolBar1.Buttons(6).Enabled = False
+
+
+            myform.Timer1.Enabled = True
+        Catch
+        End Try
+
+
+    End Sub
+
+    Public Sub ShowCustomerInformation(ByVal CustomerAction As Integer)
+        'modMain.ShowCustomerInformation(0): Add new customer
+        Dim frmCustomerDetails As frmCustomer
+
+        If CustomerAction = 0 Then
+            frmCustomerDetails = New frmCustomer("0") 'blank, but we are adding a new customer - 0
+        Else
+            If cCustomer.CustomerIndex.ToString = "" Or CustomerAction = -1 Then
+                frmCustomerDetails = New frmCustomer("") 'nobody pick first record
+            Else
+                frmCustomerDetails = New frmCustomer(cCustomer.CustomerIndex.ToString)
+            End If
+        End If
+        If CustomerAction = 0 Then 'add
+            frmCustomerDetails.nextCustomer()
+        End If
+
+        frmCustomerDetails.ShowDialog()
+        ' ShowDialog does not dispose the form when it closes.
+        frmCustomerDetails.Dispose()
+
+    End Sub
+
+
+End Module
