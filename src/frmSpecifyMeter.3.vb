@@ -9,7 +9,7 @@ Partial Public Class frmSpecifyMeter
 
 #Region "Combobox event Code"
 #Region "M22 Comboboxes"
-    Private Sub cboM22ParentModelNumber_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub cboM22ParentModelNumber_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles cboM22ParentModelNumber.SelectedIndexChanged
         Dim cmeters As clsSizedMeters
         ' Index 0 is M22. Any other index means switching to M23, which builds a new meter only
         ' after the user confirms.
@@ -91,7 +91,7 @@ Partial Public Class frmSpecifyMeter
         cmeters = Nothing
     End Sub
 
-    Private Sub cboM22ProcessFluid_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub cboM22ProcessFluid_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles cboM22ProcessFluid.SelectedIndexChanged
         ' Initialize conmbo and text box variables
         Dim dv As New DataView
         dv.Table = dsDataSetM22Features.Tables("ProcessFluid")
@@ -110,7 +110,7 @@ Partial Public Class frmSpecifyMeter
         UpdateModelCode()
     End Sub
 
-    Private Sub cboM22Flange_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub cboM22Flange_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles cboM22Flange.SelectedIndexChanged
         ' Initialize conmbo and text box variables
         Dim dv As New DataView
         dv.Table = dsDataSetM22Features.Tables("Flange")
@@ -122,12 +122,12 @@ Partial Public Class frmSpecifyMeter
         UpdateModelCode()
     End Sub
 
-    Private Sub cboM22Material_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub cboM22Material_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles cboM22Material.SelectedIndexChanged
         UpdateMaterialSize()
         UpdateModelCode()
     End Sub
 
-    Private Sub cboM22Size_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub cboM22Size_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles cboM22Size.SelectedIndexChanged
         Dim cmeters As clsSizedMeters
         ' Only a user-initiated size change sizes the meter again. The flag is cleared first, so
         ' events raised while resizing do not repeat the work.
@@ -204,7 +204,7 @@ Partial Public Class frmSpecifyMeter
         dv.Dispose()
 
     End Sub
-    Private Sub cboM22ElectronicsMounting_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub cboM22ElectronicsMounting_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles cboM22ElectronicsMounting.SelectedIndexChanged
         Dim dvEM As New DataView
         Dim FoundEM As Integer = 0
         dvEM.Table = dsDataSetM22Features.Tables("ElectronicsMounting")
@@ -234,7 +234,7 @@ Partial Public Class frmSpecifyMeter
         txtM22ElectronicsMountingM22.Text = dvEM(foundRowEM).Item("ordercode")
         dvEM.Dispose()
     End Sub
-    Private Sub cboM22DisplayOption_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub cboM22DisplayOption_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles cboM22DisplayOption.SelectedIndexChanged
         Dim dvD As New DataView
         Dim FoundD As Integer = 0
         dvD.Table = dsDataSetM22Features.Tables("DisplayOption")
@@ -245,7 +245,7 @@ Partial Public Class frmSpecifyMeter
 
         UpdateModelCode()
     End Sub
-    Private Sub cboM22InputPower_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub cboM22InputPower_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles cboM22InputPower.SelectedIndexChanged
         Dim dv As New DataView
         ' The old power code is kept so the output signal list is rebuilt both when a loop-type
         ' power is chosen and when DCL is being left.
@@ -265,7 +265,7 @@ Partial Public Class frmSpecifyMeter
         dv.Dispose()
         UpdateModelCode()
     End Sub
-    Private Sub cboM22OutputSignal_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub cboM22OutputSignal_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles cboM22OutputSignal.SelectedIndexChanged
         Dim dv As New DataView
         Dim foundRow As Integer
         dv.Table = dsDataSetM22Features.Tables("OutputSignal")
@@ -313,7 +313,7 @@ Partial Public Class frmSpecifyMeter
         UpdateModelCode()
     End Sub
 
-    Private Sub cboM22ProcessTemperature_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub cboM22ProcessTemperature_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles cboM22ProcessTemperature.SelectedIndexChanged
         Dim dv As New DataView
         dv.Table = dsDataSetM22Features.Tables("ProcessTemperature")
         dv.Sort = "description ASC"
@@ -330,7 +330,7 @@ Partial Public Class frmSpecifyMeter
     End Sub
 
     Private Sub cboM22PressureTransducer_SelectedIndexChanged( _
-            ByVal sender As Object, ByVal e As System.EventArgs)
+            ByVal sender As Object, ByVal e As System.EventArgs) Handles cboM22PressureTransducer.SelectedIndexChanged
         Dim dv As New DataView
         dv.Table = dsDataSetM22Features.Tables("PressureTransducer")
         dv.Sort = "description ASC"
@@ -407,7 +407,7 @@ Partial Public Class frmSpecifyMeter
     ''' <summary>
     ''' In this combo index 0 is M22 and index 1 is M23, so declining the switch puts Items(1) back.
     ''' </summary>
-    Private Sub cboM23ParentModelNumber_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub cboM23ParentModelNumber_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles cboM23ParentModelNumber.SelectedIndexChanged
         Dim cmeters As clsSizedMeters
         If cboM23ParentModelNumber.SelectedIndex = 0 Then
             Dim vbRes As Microsoft.VisualBasic.MsgBoxResult = MsgBox("WARNING: You are changing the type of meter." _
@@ -463,7 +463,7 @@ Partial Public Class frmSpecifyMeter
         StatusBar1.Panels(0).Text = iMeterIndex & " of " & colSpecifiedMeters.Count
         cmeters = Nothing
     End Sub
-    Private Sub cboM23ProcessFluid_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub cboM23ProcessFluid_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles cboM23ProcessFluid.SelectedIndexChanged
         ' Initialize conmbo and text box variables
         Dim dv As New DataView
         dv.Table = dsDataSetM23Features.Tables("ProcessFluid")
@@ -478,7 +478,7 @@ Partial Public Class frmSpecifyMeter
         dv.Dispose()
         UpdateModelCode()
     End Sub
-    Private Sub cboM23ProbeLength_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub cboM23ProbeLength_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles cboM23ProbeLength.SelectedIndexChanged
         ' Initialize conmbo and text box variables
         Dim dv As New DataView
         dv.Table = dsDataSetM23Features.Tables("ProbeLength")
@@ -492,7 +492,7 @@ Partial Public Class frmSpecifyMeter
 
         UpdateModelCode()
     End Sub
-    Private Sub cboM23ElectronicsMounting_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub cboM23ElectronicsMounting_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles cboM23ElectronicsMounting.SelectedIndexChanged
         Dim dv As New DataView
         dv.Table = dsDataSetM23Features.Tables("ElectronicsMounting")
         dv.Sort = "description ASC"
@@ -506,7 +506,7 @@ Partial Public Class frmSpecifyMeter
         End If
         UpdateModelCode()
     End Sub
-    Private Sub cboM23DisplayOption_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub cboM23DisplayOption_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles cboM23DisplayOption.SelectedIndexChanged
         Dim dv As New DataView
         dv.Table = dsDataSetM23Features.Tables("DisplayOption")
         dv.Sort = "description ASC"
@@ -516,7 +516,7 @@ Partial Public Class frmSpecifyMeter
 
         UpdateModelCode()
     End Sub
-    Private Sub cboM23InputPower_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub cboM23InputPower_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles cboM23InputPower.SelectedIndexChanged
         Dim dv As New DataView
         Dim tempM23InputPower As String = txtM23InputPower.Text
         Dim foundRow As Integer

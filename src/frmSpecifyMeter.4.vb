@@ -8,7 +8,7 @@ Partial Public Class frmSpecifyMeter
     ''' Turns the chosen output signal into its order code and keeps DC-L power and the 1AHL signal
     ''' paired: DC-L power forces 1AHL, and picking 1AHL forces DC-L power.
     ''' </summary>
-    Private Sub cboM23OutputSignal_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub cboM23OutputSignal_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles cboM23OutputSignal.SelectedIndexChanged
 
         ' Local variables.
         Dim irow As Integer
@@ -101,7 +101,7 @@ Partial Public Class frmSpecifyMeter
     ''' Turns the chosen process temperature into its order code. Above 500 deg F at the maximum
     ''' condition, the selection is forced to the second item in the list.
     ''' </summary>
-    Private Sub cboM23ProcessTemperature_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub cboM23ProcessTemperature_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles cboM23ProcessTemperature.SelectedIndexChanged
 
         ' Get the new input power ordercode, being aware of restrictions
         Dim irow As Integer
@@ -133,7 +133,7 @@ Partial Public Class frmSpecifyMeter
     ''' the lowest item whose range covers the maximum process pressure. It is never lowered. Any
     ''' other service always gets the first item.
     ''' </summary>
-    Private Sub cboM23PressureTransducer_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub cboM23PressureTransducer_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles cboM23PressureTransducer.SelectedIndexChanged
 
         Dim irow As Integer
         Dim dv As New DataView
@@ -180,7 +180,7 @@ Partial Public Class frmSpecifyMeter
     ''' <summary>
     ''' Turns the chosen process connection description into its order code.
     ''' </summary>
-    Private Sub cboM23ProcessConnection_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub cboM23ProcessConnection_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles cboM23ProcessConnection.SelectedIndexChanged
 
         ' Get the process connection and flange type ordercode.
 
@@ -203,7 +203,7 @@ Partial Public Class frmSpecifyMeter
     ''' After this, cCurrentlySpecifiedMeter is Nothing, so the accessory handlers below, which all
     ''' read it, must not run once the form is closing.
     ''' </summary>
-    Private Sub frmSpecifyMeter_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs)
+    Private Sub frmSpecifyMeter_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
 
         Me.dsMeterAccessories.Dispose()
         dsSelectedAccessories.Dispose()
@@ -214,7 +214,7 @@ Partial Public Class frmSpecifyMeter
     ''' <summary>
     ''' Moves the highlighted available accessory into the selected list with a quantity of 1.
     ''' </summary>
-    Private Sub btnAdd_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub btnAdd_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnAdd.Click
 
         Dim drCurrent As DataRow
 
@@ -262,7 +262,7 @@ Partial Public Class frmSpecifyMeter
     ''' <summary>
     ''' Adds one to the quantity of the highlighted selected accessory. It has no upper bound.
     ''' </summary>
-    Private Sub btnIncrement_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub btnIncrement_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnIncrement.Click
 
         ' Local variables
         Dim iqty As Integer
@@ -302,7 +302,7 @@ Partial Public Class frmSpecifyMeter
     ''' Takes one from the quantity of the highlighted selected accessory. The quantity never goes
     ''' below 1; use the remove buttons to drop an accessory.
     ''' </summary>
-    Private Sub btnDecrement_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub btnDecrement_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnDecrement.Click
 
         Dim iqty As Integer
         Dim irow As Integer
@@ -341,7 +341,7 @@ Partial Public Class frmSpecifyMeter
     ''' Moves the highlighted selected accessory back to the available list. Its quantity is
     ''' dropped, because the available rows carry only code and description.
     ''' </summary>
-    Private Sub btnRemoveItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub btnRemoveItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnRemoveItem.Click
 
         Dim drCurrent As DataRow
 
@@ -388,7 +388,7 @@ Partial Public Class frmSpecifyMeter
     ''' Moves every selected accessory back to the available list, dropping the quantities. Running
     ''' it on an empty list still rebinds the grids and sets the changed flags.
     ''' </summary>
-    Private Sub btnRemoveAll_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub btnRemoveAll_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnRemoveAll.Click
 
         Dim drCurrent As DataRow
 

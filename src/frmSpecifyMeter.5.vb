@@ -403,7 +403,7 @@ Partial Public Class frmSpecifyMeter
 		ToolBar1.Buttons(6).Enabled = True
 		mnuStoreToDatabase.Enabled = True
 	End Sub
-	Private Sub btnDelete_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+	Private Sub btnDelete_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnDelete.Click
 		'Remove the specified meter from the collection
 		colSpecifiedMeters.Remove(iMeterIndex)
 		cCurrentlySpecifiedMeter = Nothing

@@ -15,7 +15,7 @@ Partial Class frmSpecifyMeter
     ''' button, toolbar button 6 and the store menu. Button 6 is picked by index, so reordering the
     ''' toolbar buttons changes which one is enabled.
     ''' </summary>
-    Private Sub cboM22Flange_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub cboM22Flange_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles cboM22Flange.Click
 
         'Set true if changes have been made to the application.
         '------------------------------------------------------
@@ -26,7 +26,7 @@ Partial Class frmSpecifyMeter
 
     End Sub
     
-    Private Sub cboM22ElectronicsMounting_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub cboM22ElectronicsMounting_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles cboM22ElectronicsMounting.Click
 
         'Set true if changes have been made to the application.
         '------------------------------------------------------
@@ -37,7 +37,7 @@ Partial Class frmSpecifyMeter
 
     End Sub
 
-    Private Sub cboM22DisplayOption_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub cboM22DisplayOption_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles cboM22DisplayOption.Click
 
         'Set true if changes have been made to the application.
         '------------------------------------------------------
@@ -48,7 +48,7 @@ Partial Class frmSpecifyMeter
 
     End Sub
     
-    Private Sub cboM22InputPower_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub cboM22InputPower_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles cboM22InputPower.Click
 
         'Set true if changes have been made to the application.
         '------------------------------------------------------
@@ -59,7 +59,7 @@ Partial Class frmSpecifyMeter
 
     End Sub
 
-    Private Sub cboM22OutputSignal_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub cboM22OutputSignal_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles cboM22OutputSignal.Click
 
         'Set true if changes have been made to the application.
         '------------------------------------------------------
@@ -70,7 +70,7 @@ Partial Class frmSpecifyMeter
 
     End Sub
 
-    Private Sub cboM22ProcessTemperature_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub cboM22ProcessTemperature_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles cboM22ProcessTemperature.Click
 
         'Set true if changes have been made to the application.
         '------------------------------------------------------
@@ -81,7 +81,7 @@ Partial Class frmSpecifyMeter
 
     End Sub
 
-    Private Sub cboM22PressureTransducer_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub cboM22PressureTransducer_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles cboM22PressureTransducer.Click
 
         'Set true if changes have been made to the application.
         '------------------------------------------------------
@@ -96,7 +96,7 @@ Partial Class frmSpecifyMeter
     ''' This only rebuilds the model code. It does not mark the application as changed or enable the
     ''' store controls.
     ''' </summary>
-    Private Sub cbDoNotPrintMeter_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub cbDoNotPrintMeter_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles cbDoNotPrintMeter.Click
 
         'Update the model code.
         '----------------------
@@ -104,7 +104,7 @@ Partial Class frmSpecifyMeter
 
     End Sub
 
-    Private Sub txtSerialNumber_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub txtSerialNumber_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtSerialNumber.TextChanged
 
         'Set true if changes have been made to the application.
         '------------------------------------------------------
@@ -115,7 +115,7 @@ Partial Class frmSpecifyMeter
 
     End Sub
 
-    Private Sub txtSpecialNotes_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub txtSpecialNotes_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtSpecialNotes.TextChanged
 
         'Set true if changes have been made to the application.
         '------------------------------------------------------
@@ -131,7 +131,7 @@ Partial Class frmSpecifyMeter
 
 #Region " Print Procedures "
 
-    Private Sub btnPrintSizing_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub btnPrintSizing_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnPrintSizing.Click
 
         'Print the meter data.
         Call PrintSizingData()
@@ -178,7 +178,7 @@ Partial Class frmSpecifyMeter
 
     End Sub
 
-    Private Sub mnuPrintPreview_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnuPrintPreview_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuPrintPreview.Click
 
         Call PrintPreviewData()
 
@@ -214,7 +214,7 @@ Partial Class frmSpecifyMeter
 
     End Sub
 
-    Private Sub mnuPrint_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub mnuPrint_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuPrint.Click
 
         'Create an instance of a Printing Form class.
         '--------------------------------------------
@@ -351,7 +351,7 @@ Partial Class frmSpecifyMeter
 
     End Sub
 
-    Private Sub ToolBar1_ButtonClick(ByVal sender As Object, ByVal e As System.Windows.Forms.ToolBarButtonClickEventArgs)
+    Private Sub ToolBar1_ButtonClick(ByVal sender As Object, ByVal e As System.Windows.Forms.ToolBarButtonClickEventArgs) Handles ToolBar1.ButtonClick
 
         ' Dispatch is by the button's Tag text, which must match these labels exactly. A button
         ' with any other tag does nothing.
@@ -382,7 +382,7 @@ Partial Class frmSpecifyMeter
 
     End Sub
 
-    Private Sub mnuQuoteEmail_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub mnuQuoteEmail_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuQuoteEmail.Click
 
         ' Only a missing collection is rejected. An empty collection still goes on to
         ' SendEmailForQuote.
@@ -396,12 +396,12 @@ Partial Class frmSpecifyMeter
         SendEmailForQuote()
 
     End Sub
-    Private Sub cbDoNotPrintMeter_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub cbDoNotPrintMeter_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cbDoNotPrintMeter.CheckedChanged
 
 
     End Sub
 
-    Private Sub mnuSaveToFile_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub mnuSaveToFile_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuSaveToFile.Click
 
         'Use the file save dialog to temporarily store the application.
         '--------------------------------------------------------------
@@ -416,7 +416,7 @@ Partial Class frmSpecifyMeter
 
     End Sub
 
-    Private Sub mnuPrintHeader_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnuPrintHeader_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuPrintHeader.Click
 
         Dim fmNewForm As New frmPrintPreferences
 
@@ -428,13 +428,13 @@ Partial Class frmSpecifyMeter
 
     End Sub
 
-    Private Sub mnuSizingHelp_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnuSizingHelp_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuSizingHelp.Click
 
         MessageBox.Show("Help files are not currently available.")
 
     End Sub
 
-    Private Sub txtSpecialNotes_GotFocus(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub txtSpecialNotes_GotFocus(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtSpecialNotes.GotFocus
 
         ' Buttons 11 to 13 are taken by index to pair with the cut, copy and paste menu items, so
         ' the toolbar order must stay in step.
@@ -447,7 +447,7 @@ Partial Class frmSpecifyMeter
 
     End Sub
 
-    Private Sub txtSerialNumber_GotFocus(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub txtSerialNumber_GotFocus(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtSerialNumber.GotFocus
 
         ToolBar1.Buttons(11).Enabled = True
         ToolBar1.Buttons(12).Enabled = True
@@ -462,7 +462,7 @@ Partial Class frmSpecifyMeter
     ''' Any text other than exactly "L" is cleared on entry. A stored length such as "R(25)" must be
     ''' typed again each time the box is entered.
     ''' </summary>
-    Private Sub txtM23ElectronicsMounting_Enter(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub txtM23ElectronicsMounting_Enter(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtM23ElectronicsMounting.Enter
 
         'Check that the Electronics mounting is correct.
         '-----------------------------------------------
@@ -479,7 +479,7 @@ Partial Class frmSpecifyMeter
     ''' capped at 50, rounded to a whole foot and stored as "R(n)". Text starting with "R" or "L" is
     ''' kept as is, and anything else is reset to "R()".
     ''' </summary>
-    Private Sub txtM23ElectronicsMounting_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub txtM23ElectronicsMounting_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtM23ElectronicsMounting.LostFocus
 
         Dim dblMountDistance As Double
         Dim sCharString As String
@@ -550,7 +550,7 @@ Partial Class frmSpecifyMeter
     ''' Handled. Pasted text bypasses this filter, so LostFocus must still cope with text that does
     ''' not parse.
     ''' </summary>
-    Private Sub txtM23ElectronicsMounting_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
+    Private Sub txtM23ElectronicsMounting_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles txtM23ElectronicsMounting.KeyPress
 
         'This method allows only decimal entries.
         '----------------------------------------
@@ -567,7 +567,7 @@ Partial Class frmSpecifyMeter
     ''' The M22 handlers follow the same rules as the M23 handlers above and write the same
     ''' ElectronicsMounting property.
     ''' </summary>
-    Private Sub txtM22ElectronicsMountingM22_Enter(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub txtM22ElectronicsMountingM22_Enter(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtM22ElectronicsMountingM22.Enter
 
         'Check that the Electronics mounting is correct.
         '-----------------------------------------------
@@ -583,7 +583,7 @@ Partial Class frmSpecifyMeter
     ''' Same accepted forms as the M23 handler: empty gives "R()", a number is capped at 50 and
     ''' stored as "R(n)", and R or L text is kept.
     ''' </summary>
-    Private Sub txtM22ElectronicsMountingM22_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub txtM22ElectronicsMountingM22_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtM22ElectronicsMountingM22.LostFocus
 
         Dim dblMountDistance As Double
         Dim sCharString As String
@@ -640,7 +640,7 @@ Partial Class frmSpecifyMeter
 
     End Sub
 
-    Private Sub txtM22ElectronicsMountingM22_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
+    Private Sub txtM22ElectronicsMountingM22_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles txtM22ElectronicsMountingM22.KeyPress
 
         'This method allows only decimal entries.
         '----------------------------------------
@@ -653,7 +653,7 @@ Partial Class frmSpecifyMeter
 
     End Sub
 
-    Private Sub mnuStoreToDatabase_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub mnuStoreToDatabase_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuStoreToDatabase.Click
 
         StoreToDatabase()
 
@@ -664,7 +664,7 @@ Partial Class frmSpecifyMeter
     ''' first item maps to "150". Otherwise index 0 sets nothing and index 1 is "150". Results above
     ''' 6 set no flange but still run the test and the flange setup.
     ''' </summary>
-    Private Sub cboM22Flange_SelectionChangeCommitted(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub cboM22Flange_SelectionChangeCommitted(ByVal sender As Object, ByVal e As System.EventArgs) Handles cboM22Flange.SelectionChangeCommitted
 
         Dim iIndex As Integer
         Dim cConnection As String
@@ -699,7 +699,7 @@ Partial Class frmSpecifyMeter
 
     End Sub
 
-    Private Sub cboM23ProcessConnection_SelectionChangeCommitted(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub cboM23ProcessConnection_SelectionChangeCommitted(ByVal sender As Object, ByVal e As System.EventArgs) Handles cboM23ProcessConnection.SelectionChangeCommitted
 
         Dim iIndex As Integer
         Dim cMeterConfiguration As String
@@ -769,7 +769,7 @@ Partial Class frmSpecifyMeter
 
     End Sub
 
-    Private Sub mnuChangeUnits_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnuChangeUnits_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuChangeUnits.Click
 
         Dim fmChangeUnits As New frmChangeUnits
 
@@ -777,39 +777,39 @@ Partial Class frmSpecifyMeter
 
     End Sub
 
-    Private Sub mnuClose_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnuClose_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuClose.Click
 
         Me.Close()
 
     End Sub
 
-    Private Sub mnuOptions_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnuOptions_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuOptions.Click
 
         Call fmApplicationForm.UpdateUserUnits()
 
     End Sub
 
-    Private Sub txtSpecifiedMeterWarnings_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub txtSpecifiedMeterWarnings_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtSpecifiedMeterWarnings.TextChanged
 
     End Sub
 
-    Private Sub txtM23ElectronicsMounting_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub txtM23ElectronicsMounting_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtM23ElectronicsMounting.TextChanged
 
     End Sub
 
-    Private Sub txtM22ElectronicsMountingM22_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub txtM22ElectronicsMountingM22_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtM22ElectronicsMountingM22.TextChanged
 
     End Sub
 
-    Private Sub txtM23ProbeLength_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub txtM23ProbeLength_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtM23ProbeLength.TextChanged
 
     End Sub
 
-    Private Sub txtM23ElectronicsMounting_StyleChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub txtM23ElectronicsMounting_StyleChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtM23ElectronicsMounting.StyleChanged
 
     End Sub
 
-    Private Sub MenuItem6_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub MenuItem6_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem6.Click
 
     End Sub
 
