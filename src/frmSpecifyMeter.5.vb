@@ -35,7 +35,7 @@ Partial Public Class frmSpecifyMeter
 		
 		'Form Icon
 		Icon = New Drawing.Icon(Application.StartupPath & "\Icons\SpecifyMeter.ico")
-		Dim sFileName As String = Application.StartupPath & "\Icons\MeterSmall.ico"
+		Dim sFileName As String = IO.Path.Combine(Application.StartupPath, "Icons", "MeterSmall.ico")
 		Dim smallIcon As Bitmap = New Bitmap(sFileName.ToString)
 		' Add appends rather than inserting at 20. Afterwards the new icon is the last image, and
 		' images after position 20 move down by one. The list must hold more than 20 images.
@@ -104,7 +104,7 @@ Partial Public Class frmSpecifyMeter
 		End If
 	End Sub
 	
-	Private Function LoadApplicationFromDatabase() As Boolean
+	Friend Function LoadApplicationFromDatabase() As Boolean
 		Dim frmOpenDb As New frmDataBaseOpen
 		frmOpenDb.DataGrid1.PreferredColumnWidth = 85
 		frmOpenDb.DataGrid1.DataSource = frmOpenDb.dsAppOpenOnly.Application
@@ -152,7 +152,7 @@ Partial Public Class frmSpecifyMeter
 	Private Sub btnDatabaseStore_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnDatabaseStore.Click
 		StoreToDatabase()
 	End Sub
-	Private Sub StoreToDatabase()
+	Friend Sub StoreToDatabase()
 		Dim iAnswer As MsgBoxResult
 		
 		Dim lCustomerIndex As Integer

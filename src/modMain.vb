@@ -24,12 +24,13 @@ Module modMain
 
             strl = Len(cmd)
             strl2 = InStr(cmd, ".exe", CompareMethod.Text)
-            ' Starts seven characters after the start of ".exe", skipping the rest of the program
-            ' path.
-            cmd = Mid$(cmd, strl2 + 7, strl)
+            ' Starts right after ".exe" (Mono: "/path/VortexSizer.exe /path/app.vta"), and quotes
+            ' around a path with spaces become spaces.
+            cmd = Mid$(cmd, strl2 + 4, strl)
+            cmd = Replace(cmd, Chr(34), " ")
             strl2 = InStr(cmd, ".vta", CompareMethod.Text)
-            ' From position 2 with length strl2+2, the text ends on the last letter of ".vta";
-            ' with ".vta" at 10 this keeps characters 2 to 13.
+            ' From position 2 with length strl2+2, the text ends on the last letter of ".vta",
+            ' skipping the separator before the path.
             cmd = Mid(cmd, 2, strl2 + 2)
             cmd = Trim(cmd)
             LoadApplicationData(cmd.ToString)
