@@ -139,9 +139,9 @@ Partial Public Class frmSpecifyMeter
 			
 			'grab other fluid information records
 			
-			If cApplication.ApplicationName = "Other Gas" Then
+			If cApplication.ApplicationFluidType = "Other Gas" Then
 				SetupOtherGasProperties(OleDbConNewAppUpdate, OleDbDaOtherLiquids, cApplication.ApplicationFluid)
-			ElseIf cApplication.ApplicationName = "Other Liquid" Then 
+			ElseIf cApplication.ApplicationFluidType = "Other Liquid" Then 
 				SetupOtherLiquidProperties(OleDbConNewAppUpdate, OleDbDaOtherLiquids, cApplication.ApplicationFluid)
 			End If
 			

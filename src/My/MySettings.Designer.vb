@@ -108,5 +108,14 @@ Namespace My
                 Return CType(Me("unitsConnectionString"),String)
             End Get
         End Property
+        
+        <Global.System.Configuration.ApplicationScopedSettingAttribute(),  _
+         Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
+         Global.System.Configuration.DefaultSettingValueAttribute("quotes@localhost")>  _
+        Public ReadOnly Property QuoteEmailAddress() As String
+            Get
+                Return CType(Me("QuoteEmailAddress"),String)
+            End Get
+        End Property
     End Class
 End Namespace

@@ -1,0 +1,309 @@
+''' <summary>
+''' Picks the user's unit of each quantity the program shows from the units database; OK keeps the
+''' choice in cDefaults and defaults.mdb.
+''' </summary>
+Public Class frmChangeUnits
+    Inherits System.Windows.Forms.Form
+
+#Region " Windows Form Designer generated code "
+
+    Public Sub New()
+        MyBase.New()
+
+        'This call is required by the Windows Form Designer.
+        InitializeComponent()
+
+        Dim drUnit As DataRow
+        Dim i As Integer
+
+        'List the units of each quantity and select the one in use.
+        '-----------------------------------------------------------
+        cboUnits = New ComboBox() {cboFlowVolumeUnit, cboFlowMassUnit, cboFlowTimeUnit, cboPressureUnit, _
+            cboTemperatureUnit, cboLengthUnit, cboVelocityUnit, cboDensityUnit, cboViscosityUnit}
+        For i = 0 To cboUnits.Length - 1
+            For Each drUnit In dsgDataSetUnits.Tables(UnitTables(i)).Rows
+                cboUnits(i).Items.Add(CStr(drUnit("abbrv")))
+            Next
+            cboUnits(i).SelectedIndex = cboUnits(i).FindStringExact(CStr(CallByName(cDefaults, sDefaults(i), CallType.Get)))
+        Next
+
+    End Sub
+
+    'Form overrides dispose to clean up the component list.
+    Protected Overloads Overrides Sub Dispose(ByVal disposing As Boolean)
+        If disposing Then
+            If Not (components Is Nothing) Then
+                components.Dispose()
+            End If
+        End If
+        MyBase.Dispose(disposing)
+    End Sub
+
+    'Required by the Windows Form Designer
+    Private components As System.ComponentModel.IContainer
+
+    'NOTE: The following procedure is required by the Windows Form Designer
+    'It can be modified using the Windows Form Designer.
+    'Do not modify it using the code editor.
+    Friend WithEvents lblFlowVolumeUnit As System.Windows.Forms.Label
+    Friend WithEvents cboFlowVolumeUnit As System.Windows.Forms.ComboBox
+    Friend WithEvents lblFlowMassUnit As System.Windows.Forms.Label
+    Friend WithEvents cboFlowMassUnit As System.Windows.Forms.ComboBox
+    Friend WithEvents lblFlowTimeUnit As System.Windows.Forms.Label
+    Friend WithEvents cboFlowTimeUnit As System.Windows.Forms.ComboBox
+    Friend WithEvents lblPressureUnit As System.Windows.Forms.Label
+    Friend WithEvents cboPressureUnit As System.Windows.Forms.ComboBox
+    Friend WithEvents lblTemperatureUnit As System.Windows.Forms.Label
+    Friend WithEvents cboTemperatureUnit As System.Windows.Forms.ComboBox
+    Friend WithEvents lblLengthUnit As System.Windows.Forms.Label
+    Friend WithEvents cboLengthUnit As System.Windows.Forms.ComboBox
+    Friend WithEvents lblVelocityUnit As System.Windows.Forms.Label
+    Friend WithEvents cboVelocityUnit As System.Windows.Forms.ComboBox
+    Friend WithEvents lblDensityUnit As System.Windows.Forms.Label
+    Friend WithEvents cboDensityUnit As System.Windows.Forms.ComboBox
+    Friend WithEvents lblViscosityUnit As System.Windows.Forms.Label
+    Friend WithEvents cboViscosityUnit As System.Windows.Forms.ComboBox
+    Friend WithEvents btnOK As System.Windows.Forms.Button
+    Friend WithEvents btnCancel As System.Windows.Forms.Button
+    <System.Diagnostics.DebuggerStepThrough()> Private Sub InitializeComponent()
+        Me.lblFlowVolumeUnit = New System.Windows.Forms.Label
+        Me.cboFlowVolumeUnit = New System.Windows.Forms.ComboBox
+        Me.lblFlowMassUnit = New System.Windows.Forms.Label
+        Me.cboFlowMassUnit = New System.Windows.Forms.ComboBox
+        Me.lblFlowTimeUnit = New System.Windows.Forms.Label
+        Me.cboFlowTimeUnit = New System.Windows.Forms.ComboBox
+        Me.lblPressureUnit = New System.Windows.Forms.Label
+        Me.cboPressureUnit = New System.Windows.Forms.ComboBox
+        Me.lblTemperatureUnit = New System.Windows.Forms.Label
+        Me.cboTemperatureUnit = New System.Windows.Forms.ComboBox
+        Me.lblLengthUnit = New System.Windows.Forms.Label
+        Me.cboLengthUnit = New System.Windows.Forms.ComboBox
+        Me.lblVelocityUnit = New System.Windows.Forms.Label
+        Me.cboVelocityUnit = New System.Windows.Forms.ComboBox
+        Me.lblDensityUnit = New System.Windows.Forms.Label
+        Me.cboDensityUnit = New System.Windows.Forms.ComboBox
+        Me.lblViscosityUnit = New System.Windows.Forms.Label
+        Me.cboViscosityUnit = New System.Windows.Forms.ComboBox
+        Me.btnOK = New System.Windows.Forms.Button
+        Me.btnCancel = New System.Windows.Forms.Button
+        Me.SuspendLayout()
+        '
+        'lblFlowVolumeUnit
+        '
+        Me.lblFlowVolumeUnit.Location = New System.Drawing.Point(12, 15)
+        Me.lblFlowVolumeUnit.Name = "lblFlowVolumeUnit"
+        Me.lblFlowVolumeUnit.Size = New System.Drawing.Size(90, 16)
+        Me.lblFlowVolumeUnit.Text = "Flow Volume"
+        '
+        'cboFlowVolumeUnit
+        '
+        Me.cboFlowVolumeUnit.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
+        Me.cboFlowVolumeUnit.Location = New System.Drawing.Point(108, 12)
+        Me.cboFlowVolumeUnit.Name = "cboFlowVolumeUnit"
+        Me.cboFlowVolumeUnit.Size = New System.Drawing.Size(130, 21)
+        Me.cboFlowVolumeUnit.TabIndex = 0
+        '
+        'lblFlowMassUnit
+        '
+        Me.lblFlowMassUnit.Location = New System.Drawing.Point(12, 42)
+        Me.lblFlowMassUnit.Name = "lblFlowMassUnit"
+        Me.lblFlowMassUnit.Size = New System.Drawing.Size(90, 16)
+        Me.lblFlowMassUnit.Text = "Flow Mass"
+        '
+        'cboFlowMassUnit
+        '
+        Me.cboFlowMassUnit.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
+        Me.cboFlowMassUnit.Location = New System.Drawing.Point(108, 39)
+        Me.cboFlowMassUnit.Name = "cboFlowMassUnit"
+        Me.cboFlowMassUnit.Size = New System.Drawing.Size(130, 21)
+        Me.cboFlowMassUnit.TabIndex = 1
+        '
+        'lblFlowTimeUnit
+        '
+        Me.lblFlowTimeUnit.Location = New System.Drawing.Point(12, 69)
+        Me.lblFlowTimeUnit.Name = "lblFlowTimeUnit"
+        Me.lblFlowTimeUnit.Size = New System.Drawing.Size(90, 16)
+        Me.lblFlowTimeUnit.Text = "Flow Time"
+        '
+        'cboFlowTimeUnit
+        '
+        Me.cboFlowTimeUnit.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
+        Me.cboFlowTimeUnit.Location = New System.Drawing.Point(108, 66)
+        Me.cboFlowTimeUnit.Name = "cboFlowTimeUnit"
+        Me.cboFlowTimeUnit.Size = New System.Drawing.Size(130, 21)
+        Me.cboFlowTimeUnit.TabIndex = 2
+        '
+        'lblPressureUnit
+        '
+        Me.lblPressureUnit.Location = New System.Drawing.Point(12, 96)
+        Me.lblPressureUnit.Name = "lblPressureUnit"
+        Me.lblPressureUnit.Size = New System.Drawing.Size(90, 16)
+        Me.lblPressureUnit.Text = "Pressure"
+        '
+        'cboPressureUnit
+        '
+        Me.cboPressureUnit.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
+        Me.cboPressureUnit.Location = New System.Drawing.Point(108, 93)
+        Me.cboPressureUnit.Name = "cboPressureUnit"
+        Me.cboPressureUnit.Size = New System.Drawing.Size(130, 21)
+        Me.cboPressureUnit.TabIndex = 3
+        '
+        'lblTemperatureUnit
+        '
+        Me.lblTemperatureUnit.Location = New System.Drawing.Point(12, 123)
+        Me.lblTemperatureUnit.Name = "lblTemperatureUnit"
+        Me.lblTemperatureUnit.Size = New System.Drawing.Size(90, 16)
+        Me.lblTemperatureUnit.Text = "Temperature"
+        '
+        'cboTemperatureUnit
+        '
+        Me.cboTemperatureUnit.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
+        Me.cboTemperatureUnit.Location = New System.Drawing.Point(108, 120)
+        Me.cboTemperatureUnit.Name = "cboTemperatureUnit"
+        Me.cboTemperatureUnit.Size = New System.Drawing.Size(130, 21)
+        Me.cboTemperatureUnit.TabIndex = 4
+        '
+        'lblLengthUnit
+        '
+        Me.lblLengthUnit.Location = New System.Drawing.Point(12, 150)
+        Me.lblLengthUnit.Name = "lblLengthUnit"
+        Me.lblLengthUnit.Size = New System.Drawing.Size(90, 16)
+        Me.lblLengthUnit.Text = "Length"
+        '
+        'cboLengthUnit
+        '
+        Me.cboLengthUnit.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
+        Me.cboLengthUnit.Location = New System.Drawing.Point(108, 147)
+        Me.cboLengthUnit.Name = "cboLengthUnit"
+        Me.cboLengthUnit.Size = New System.Drawing.Size(130, 21)
+        Me.cboLengthUnit.TabIndex = 5
+        '
+        'lblVelocityUnit
+        '
+        Me.lblVelocityUnit.Location = New System.Drawing.Point(12, 177)
+        Me.lblVelocityUnit.Name = "lblVelocityUnit"
+        Me.lblVelocityUnit.Size = New System.Drawing.Size(90, 16)
+        Me.lblVelocityUnit.Text = "Velocity"
+        '
+        'cboVelocityUnit
+        '
+        Me.cboVelocityUnit.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
+        Me.cboVelocityUnit.Location = New System.Drawing.Point(108, 174)
+        Me.cboVelocityUnit.Name = "cboVelocityUnit"
+        Me.cboVelocityUnit.Size = New System.Drawing.Size(130, 21)
+        Me.cboVelocityUnit.TabIndex = 6
+        '
+        'lblDensityUnit
+        '
+        Me.lblDensityUnit.Location = New System.Drawing.Point(12, 204)
+        Me.lblDensityUnit.Name = "lblDensityUnit"
+        Me.lblDensityUnit.Size = New System.Drawing.Size(90, 16)
+        Me.lblDensityUnit.Text = "Density"
+        '
+        'cboDensityUnit
+        '
+        Me.cboDensityUnit.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
+        Me.cboDensityUnit.Location = New System.Drawing.Point(108, 201)
+        Me.cboDensityUnit.Name = "cboDensityUnit"
+        Me.cboDensityUnit.Size = New System.Drawing.Size(130, 21)
+        Me.cboDensityUnit.TabIndex = 7
+        '
+        'lblViscosityUnit
+        '
+        Me.lblViscosityUnit.Location = New System.Drawing.Point(12, 231)
+        Me.lblViscosityUnit.Name = "lblViscosityUnit"
+        Me.lblViscosityUnit.Size = New System.Drawing.Size(90, 16)
+        Me.lblViscosityUnit.Text = "Viscosity"
+        '
+        'cboViscosityUnit
+        '
+        Me.cboViscosityUnit.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
+        Me.cboViscosityUnit.Location = New System.Drawing.Point(108, 228)
+        Me.cboViscosityUnit.Name = "cboViscosityUnit"
+        Me.cboViscosityUnit.Size = New System.Drawing.Size(130, 21)
+        Me.cboViscosityUnit.TabIndex = 8
+        '
+        'btnOK
+        '
+        Me.btnOK.Location = New System.Drawing.Point(82, 263)
+        Me.btnOK.Name = "btnOK"
+        Me.btnOK.TabIndex = 9
+        Me.btnOK.Text = "OK"
+        '
+        'btnCancel
+        '
+        Me.btnCancel.Location = New System.Drawing.Point(163, 263)
+        Me.btnCancel.Name = "btnCancel"
+        Me.btnCancel.TabIndex = 10
+        Me.btnCancel.Text = "Cancel"
+        '
+        'frmChangeUnits
+        '
+        Me.ClientSize = New System.Drawing.Size(250, 296)
+        Me.Controls.Add(Me.lblFlowVolumeUnit)
+        Me.Controls.Add(Me.cboFlowVolumeUnit)
+        Me.Controls.Add(Me.lblFlowMassUnit)
+        Me.Controls.Add(Me.cboFlowMassUnit)
+        Me.Controls.Add(Me.lblFlowTimeUnit)
+        Me.Controls.Add(Me.cboFlowTimeUnit)
+        Me.Controls.Add(Me.lblPressureUnit)
+        Me.Controls.Add(Me.cboPressureUnit)
+        Me.Controls.Add(Me.lblTemperatureUnit)
+        Me.Controls.Add(Me.cboTemperatureUnit)
+        Me.Controls.Add(Me.lblLengthUnit)
+        Me.Controls.Add(Me.cboLengthUnit)
+        Me.Controls.Add(Me.lblVelocityUnit)
+        Me.Controls.Add(Me.cboVelocityUnit)
+        Me.Controls.Add(Me.lblDensityUnit)
+        Me.Controls.Add(Me.cboDensityUnit)
+        Me.Controls.Add(Me.lblViscosityUnit)
+        Me.Controls.Add(Me.cboViscosityUnit)
+        Me.Controls.Add(Me.btnOK)
+        Me.Controls.Add(Me.btnCancel)
+        Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.FixedDialog
+        Me.MaximizeBox = False
+        Me.MinimizeBox = False
+        Me.Name = "frmChangeUnits"
+        Me.ShowInTaskbar = False
+        Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterParent
+        Me.Text = "Change Units"
+        Me.ResumeLayout(False)
+
+    End Sub
+
+#End Region
+
+#Region "Form Private Variables"
+    ''' <summary>
+    ''' The combos in the order of the unit tables (modDatabase.UnitTables), and the cDefaults unit
+    ''' each one sets.
+    ''' </summary>
+    Private cboUnits() As ComboBox
+    Private ReadOnly sDefaults() As String = {"FlowVolumeUnit", "FlowMassUnit", "FlowTimeUnit", "PressureUnit", _
+        "TemperatureUnit", "LengthUnit", "VelocityUnit", "DensityUnit", "ViscosityUnit"}
+#End Region
+
+    ''' <summary>
+    ''' Keeps the chosen units; a quantity with no unit selected keeps its unit.
+    ''' </summary>
+    Private Sub btnOK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnOK.Click
+
+        Dim i As Integer
+
+        For i = 0 To cboUnits.Length - 1
+            If cboUnits(i).SelectedIndex >= 0 Then
+                CallByName(cDefaults, sDefaults(i), CallType.Let, CStr(cboUnits(i).SelectedItem))
+            End If
+        Next
+        cDefaults.SaveDefaults()
+        Me.Close()
+
+    End Sub
+
+    Private Sub btnCancel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnCancel.Click
+
+        Me.Close()
+
+    End Sub
+
+End Class
