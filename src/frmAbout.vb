@@ -41,29 +41,14 @@ Public Class frmAbout
         Me.lblVersion = New System.Windows.Forms.Label
         Me.btnOK = New System.Windows.Forms.Button
         Me.SuspendLayout()
-        '
-        'lblProductLine
-        '
         Me.lblProductLine.Font = New System.Drawing.Font("Microsoft Sans Serif", 12.0!, System.Drawing.FontStyle.Bold)
         Me.lblProductLine.Location = New System.Drawing.Point(12, 16)
-        Me.lblProductLine.Name = "lblProductLine"
         Me.lblProductLine.Size = New System.Drawing.Size(296, 24)
-        '
-        'lblVersion
-        '
         Me.lblVersion.Location = New System.Drawing.Point(12, 48)
-        Me.lblVersion.Name = "lblVersion"
         Me.lblVersion.Size = New System.Drawing.Size(296, 16)
-        '
-        'btnOK
-        '
         Me.btnOK.Location = New System.Drawing.Point(233, 80)
-        Me.btnOK.Name = "btnOK"
         Me.btnOK.TabIndex = 0
         Me.btnOK.Text = "OK"
-        '
-        'frmAbout
-        '
         Me.AcceptButton = Me.btnOK
         Me.ClientSize = New System.Drawing.Size(320, 115)
         Me.Controls.Add(Me.lblProductLine)
@@ -72,7 +57,6 @@ Public Class frmAbout
         Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.FixedDialog
         Me.MaximizeBox = False
         Me.MinimizeBox = False
-        Me.Name = "frmAbout"
         Me.ShowInTaskbar = False
         Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterParent
         Me.Text = "About"

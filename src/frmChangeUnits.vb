@@ -87,158 +87,75 @@ Public Class frmChangeUnits
         Me.btnOK = New System.Windows.Forms.Button
         Me.btnCancel = New System.Windows.Forms.Button
         Me.SuspendLayout()
-        '
-        'lblFlowVolumeUnit
-        '
         Me.lblFlowVolumeUnit.Location = New System.Drawing.Point(12, 15)
-        Me.lblFlowVolumeUnit.Name = "lblFlowVolumeUnit"
         Me.lblFlowVolumeUnit.Size = New System.Drawing.Size(90, 16)
         Me.lblFlowVolumeUnit.Text = "Flow Volume"
-        '
-        'cboFlowVolumeUnit
-        '
         Me.cboFlowVolumeUnit.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
         Me.cboFlowVolumeUnit.Location = New System.Drawing.Point(108, 12)
-        Me.cboFlowVolumeUnit.Name = "cboFlowVolumeUnit"
         Me.cboFlowVolumeUnit.Size = New System.Drawing.Size(130, 21)
         Me.cboFlowVolumeUnit.TabIndex = 0
-        '
-        'lblFlowMassUnit
-        '
         Me.lblFlowMassUnit.Location = New System.Drawing.Point(12, 42)
-        Me.lblFlowMassUnit.Name = "lblFlowMassUnit"
         Me.lblFlowMassUnit.Size = New System.Drawing.Size(90, 16)
         Me.lblFlowMassUnit.Text = "Flow Mass"
-        '
-        'cboFlowMassUnit
-        '
         Me.cboFlowMassUnit.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
         Me.cboFlowMassUnit.Location = New System.Drawing.Point(108, 39)
-        Me.cboFlowMassUnit.Name = "cboFlowMassUnit"
         Me.cboFlowMassUnit.Size = New System.Drawing.Size(130, 21)
         Me.cboFlowMassUnit.TabIndex = 1
-        '
-        'lblFlowTimeUnit
-        '
         Me.lblFlowTimeUnit.Location = New System.Drawing.Point(12, 69)
-        Me.lblFlowTimeUnit.Name = "lblFlowTimeUnit"
         Me.lblFlowTimeUnit.Size = New System.Drawing.Size(90, 16)
         Me.lblFlowTimeUnit.Text = "Flow Time"
-        '
-        'cboFlowTimeUnit
-        '
         Me.cboFlowTimeUnit.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
         Me.cboFlowTimeUnit.Location = New System.Drawing.Point(108, 66)
-        Me.cboFlowTimeUnit.Name = "cboFlowTimeUnit"
         Me.cboFlowTimeUnit.Size = New System.Drawing.Size(130, 21)
         Me.cboFlowTimeUnit.TabIndex = 2
-        '
-        'lblPressureUnit
-        '
         Me.lblPressureUnit.Location = New System.Drawing.Point(12, 96)
-        Me.lblPressureUnit.Name = "lblPressureUnit"
         Me.lblPressureUnit.Size = New System.Drawing.Size(90, 16)
         Me.lblPressureUnit.Text = "Pressure"
-        '
-        'cboPressureUnit
-        '
         Me.cboPressureUnit.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
         Me.cboPressureUnit.Location = New System.Drawing.Point(108, 93)
-        Me.cboPressureUnit.Name = "cboPressureUnit"
         Me.cboPressureUnit.Size = New System.Drawing.Size(130, 21)
         Me.cboPressureUnit.TabIndex = 3
-        '
-        'lblTemperatureUnit
-        '
         Me.lblTemperatureUnit.Location = New System.Drawing.Point(12, 123)
-        Me.lblTemperatureUnit.Name = "lblTemperatureUnit"
         Me.lblTemperatureUnit.Size = New System.Drawing.Size(90, 16)
         Me.lblTemperatureUnit.Text = "Temperature"
-        '
-        'cboTemperatureUnit
-        '
         Me.cboTemperatureUnit.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
         Me.cboTemperatureUnit.Location = New System.Drawing.Point(108, 120)
-        Me.cboTemperatureUnit.Name = "cboTemperatureUnit"
         Me.cboTemperatureUnit.Size = New System.Drawing.Size(130, 21)
         Me.cboTemperatureUnit.TabIndex = 4
-        '
-        'lblLengthUnit
-        '
         Me.lblLengthUnit.Location = New System.Drawing.Point(12, 150)
-        Me.lblLengthUnit.Name = "lblLengthUnit"
         Me.lblLengthUnit.Size = New System.Drawing.Size(90, 16)
         Me.lblLengthUnit.Text = "Length"
-        '
-        'cboLengthUnit
-        '
         Me.cboLengthUnit.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
         Me.cboLengthUnit.Location = New System.Drawing.Point(108, 147)
-        Me.cboLengthUnit.Name = "cboLengthUnit"
         Me.cboLengthUnit.Size = New System.Drawing.Size(130, 21)
         Me.cboLengthUnit.TabIndex = 5
-        '
-        'lblVelocityUnit
-        '
         Me.lblVelocityUnit.Location = New System.Drawing.Point(12, 177)
-        Me.lblVelocityUnit.Name = "lblVelocityUnit"
         Me.lblVelocityUnit.Size = New System.Drawing.Size(90, 16)
         Me.lblVelocityUnit.Text = "Velocity"
-        '
-        'cboVelocityUnit
-        '
         Me.cboVelocityUnit.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
         Me.cboVelocityUnit.Location = New System.Drawing.Point(108, 174)
-        Me.cboVelocityUnit.Name = "cboVelocityUnit"
         Me.cboVelocityUnit.Size = New System.Drawing.Size(130, 21)
         Me.cboVelocityUnit.TabIndex = 6
-        '
-        'lblDensityUnit
-        '
         Me.lblDensityUnit.Location = New System.Drawing.Point(12, 204)
-        Me.lblDensityUnit.Name = "lblDensityUnit"
         Me.lblDensityUnit.Size = New System.Drawing.Size(90, 16)
         Me.lblDensityUnit.Text = "Density"
-        '
-        'cboDensityUnit
-        '
         Me.cboDensityUnit.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
         Me.cboDensityUnit.Location = New System.Drawing.Point(108, 201)
-        Me.cboDensityUnit.Name = "cboDensityUnit"
         Me.cboDensityUnit.Size = New System.Drawing.Size(130, 21)
         Me.cboDensityUnit.TabIndex = 7
-        '
-        'lblViscosityUnit
-        '
         Me.lblViscosityUnit.Location = New System.Drawing.Point(12, 231)
-        Me.lblViscosityUnit.Name = "lblViscosityUnit"
         Me.lblViscosityUnit.Size = New System.Drawing.Size(90, 16)
         Me.lblViscosityUnit.Text = "Viscosity"
-        '
-        'cboViscosityUnit
-        '
         Me.cboViscosityUnit.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
         Me.cboViscosityUnit.Location = New System.Drawing.Point(108, 228)
-        Me.cboViscosityUnit.Name = "cboViscosityUnit"
         Me.cboViscosityUnit.Size = New System.Drawing.Size(130, 21)
         Me.cboViscosityUnit.TabIndex = 8
-        '
-        'btnOK
-        '
         Me.btnOK.Location = New System.Drawing.Point(82, 263)
-        Me.btnOK.Name = "btnOK"
         Me.btnOK.TabIndex = 9
         Me.btnOK.Text = "OK"
-        '
-        'btnCancel
-        '
         Me.btnCancel.Location = New System.Drawing.Point(163, 263)
-        Me.btnCancel.Name = "btnCancel"
         Me.btnCancel.TabIndex = 10
         Me.btnCancel.Text = "Cancel"
-        '
-        'frmChangeUnits
-        '
         Me.ClientSize = New System.Drawing.Size(250, 296)
         Me.Controls.Add(Me.lblFlowVolumeUnit)
         Me.Controls.Add(Me.cboFlowVolumeUnit)
@@ -263,7 +180,6 @@ Public Class frmChangeUnits
         Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.FixedDialog
         Me.MaximizeBox = False
         Me.MinimizeBox = False
-        Me.Name = "frmChangeUnits"
         Me.ShowInTaskbar = False
         Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterParent
         Me.Text = "Change Units"

@@ -107,175 +107,75 @@ Public Class frmCustomer
         Me.OleDbDaNewApps = New System.Data.OleDb.OleDbDataAdapter
         Me.OleDbSelectCommand1 = New System.Data.OleDb.OleDbCommand
         Me.SuspendLayout()
-        '
-        'lblCompanyName
-        '
         Me.lblCompanyName.Location = New System.Drawing.Point(12, 15)
-        Me.lblCompanyName.Name = "lblCompanyName"
         Me.lblCompanyName.Size = New System.Drawing.Size(92, 16)
         Me.lblCompanyName.Text = "Company Name"
-        '
-        'txtCompanyName
-        '
         Me.txtCompanyName.Location = New System.Drawing.Point(110, 12)
-        Me.txtCompanyName.Name = "txtCompanyName"
         Me.txtCompanyName.Size = New System.Drawing.Size(260, 20)
         Me.txtCompanyName.TabIndex = 0
-        '
-        'lblContactName
-        '
         Me.lblContactName.Location = New System.Drawing.Point(12, 41)
-        Me.lblContactName.Name = "lblContactName"
         Me.lblContactName.Size = New System.Drawing.Size(92, 16)
         Me.lblContactName.Text = "Contact Name"
-        '
-        'txtContactName
-        '
         Me.txtContactName.Location = New System.Drawing.Point(110, 38)
-        Me.txtContactName.Name = "txtContactName"
         Me.txtContactName.Size = New System.Drawing.Size(260, 20)
         Me.txtContactName.TabIndex = 1
-        '
-        'lblAddress
-        '
         Me.lblAddress.Location = New System.Drawing.Point(12, 67)
-        Me.lblAddress.Name = "lblAddress"
         Me.lblAddress.Size = New System.Drawing.Size(92, 16)
         Me.lblAddress.Text = "Address"
-        '
-        'txtAddress
-        '
         Me.txtAddress.Location = New System.Drawing.Point(110, 64)
-        Me.txtAddress.Name = "txtAddress"
         Me.txtAddress.Size = New System.Drawing.Size(260, 20)
         Me.txtAddress.TabIndex = 2
-        '
-        'lblCity
-        '
         Me.lblCity.Location = New System.Drawing.Point(12, 93)
-        Me.lblCity.Name = "lblCity"
         Me.lblCity.Size = New System.Drawing.Size(92, 16)
         Me.lblCity.Text = "City"
-        '
-        'txtCity
-        '
         Me.txtCity.Location = New System.Drawing.Point(110, 90)
-        Me.txtCity.Name = "txtCity"
         Me.txtCity.Size = New System.Drawing.Size(260, 20)
         Me.txtCity.TabIndex = 3
-        '
-        'lblState
-        '
         Me.lblState.Location = New System.Drawing.Point(12, 119)
-        Me.lblState.Name = "lblState"
         Me.lblState.Size = New System.Drawing.Size(92, 16)
         Me.lblState.Text = "State"
-        '
-        'txtState
-        '
         Me.txtState.Location = New System.Drawing.Point(110, 116)
-        Me.txtState.Name = "txtState"
         Me.txtState.Size = New System.Drawing.Size(260, 20)
         Me.txtState.TabIndex = 4
-        '
-        'lblPostalCode
-        '
         Me.lblPostalCode.Location = New System.Drawing.Point(12, 145)
-        Me.lblPostalCode.Name = "lblPostalCode"
         Me.lblPostalCode.Size = New System.Drawing.Size(92, 16)
         Me.lblPostalCode.Text = "Postal Code"
-        '
-        'txtPostalCode
-        '
         Me.txtPostalCode.Location = New System.Drawing.Point(110, 142)
-        Me.txtPostalCode.Name = "txtPostalCode"
         Me.txtPostalCode.Size = New System.Drawing.Size(260, 20)
         Me.txtPostalCode.TabIndex = 5
-        '
-        'lblCountry
-        '
         Me.lblCountry.Location = New System.Drawing.Point(12, 171)
-        Me.lblCountry.Name = "lblCountry"
         Me.lblCountry.Size = New System.Drawing.Size(92, 16)
         Me.lblCountry.Text = "Country"
-        '
-        'txtCountry
-        '
         Me.txtCountry.Location = New System.Drawing.Point(110, 168)
-        Me.txtCountry.Name = "txtCountry"
         Me.txtCountry.Size = New System.Drawing.Size(260, 20)
         Me.txtCountry.TabIndex = 6
-        '
-        'lblPhone
-        '
         Me.lblPhone.Location = New System.Drawing.Point(12, 197)
-        Me.lblPhone.Name = "lblPhone"
         Me.lblPhone.Size = New System.Drawing.Size(92, 16)
         Me.lblPhone.Text = "Phone"
-        '
-        'txtPhone
-        '
         Me.txtPhone.Location = New System.Drawing.Point(110, 194)
-        Me.txtPhone.Name = "txtPhone"
         Me.txtPhone.Size = New System.Drawing.Size(260, 20)
         Me.txtPhone.TabIndex = 7
-        '
-        'lblFax
-        '
         Me.lblFax.Location = New System.Drawing.Point(12, 223)
-        Me.lblFax.Name = "lblFax"
         Me.lblFax.Size = New System.Drawing.Size(92, 16)
         Me.lblFax.Text = "Fax"
-        '
-        'txtFax
-        '
         Me.txtFax.Location = New System.Drawing.Point(110, 220)
-        Me.txtFax.Name = "txtFax"
         Me.txtFax.Size = New System.Drawing.Size(260, 20)
         Me.txtFax.TabIndex = 8
-        '
-        'lblEmail
-        '
         Me.lblEmail.Location = New System.Drawing.Point(12, 249)
-        Me.lblEmail.Name = "lblEmail"
         Me.lblEmail.Size = New System.Drawing.Size(92, 16)
         Me.lblEmail.Text = "Email"
-        '
-        'txtEmail
-        '
         Me.txtEmail.Location = New System.Drawing.Point(110, 246)
-        Me.txtEmail.Name = "txtEmail"
         Me.txtEmail.Size = New System.Drawing.Size(260, 20)
         Me.txtEmail.TabIndex = 9
-        '
-        'btnSave
-        '
         Me.btnSave.Location = New System.Drawing.Point(214, 284)
-        Me.btnSave.Name = "btnSave"
         Me.btnSave.TabIndex = 10
         Me.btnSave.Text = "&Save"
-        '
-        'btnClose
-        '
         Me.btnClose.Location = New System.Drawing.Point(295, 284)
-        Me.btnClose.Name = "btnClose"
         Me.btnClose.TabIndex = 11
         Me.btnClose.Text = "&Close"
-        '
-        'OleDbConNewApps
-        '
         Me.OleDbConNewApps.ConnectionString = My.Settings.newappsConnectionString
-        '
-        'OleDbDaNewApps
-        '
         Me.OleDbDaNewApps.SelectCommand = Me.OleDbSelectCommand1
-        '
-        'OleDbSelectCommand1
-        '
         Me.OleDbSelectCommand1.Connection = Me.OleDbConNewApps
-        '
-        'frmCustomer
-        '
         Me.ClientSize = New System.Drawing.Size(382, 319)
         Me.Controls.Add(Me.lblCompanyName)
         Me.Controls.Add(Me.txtCompanyName)
@@ -302,7 +202,6 @@ Public Class frmCustomer
         Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.FixedDialog
         Me.MaximizeBox = False
         Me.MinimizeBox = False
-        Me.Name = "frmCustomer"
         Me.ShowInTaskbar = False
         Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterParent
         Me.Text = "Customer Information"

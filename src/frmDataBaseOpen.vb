@@ -60,55 +60,30 @@ Public Class frmDataBaseOpen
         CType(Me.dsAppOpenOnly, System.ComponentModel.ISupportInitialize).BeginInit()
         CType(Me.dsDataSetCustomer, System.ComponentModel.ISupportInitialize).BeginInit()
         Me.SuspendLayout()
-        '
-        'DataGrid1
-        '
         Me.DataGrid1.AllowSorting = False
         Me.DataGrid1.Anchor = CType((((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Bottom) _
             Or System.Windows.Forms.AnchorStyles.Left) Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
         Me.DataGrid1.CaptionVisible = False
         Me.DataGrid1.Location = New System.Drawing.Point(8, 8)
-        Me.DataGrid1.Name = "DataGrid1"
         Me.DataGrid1.ReadOnly = True
         Me.DataGrid1.Size = New System.Drawing.Size(576, 264)
         Me.DataGrid1.TabIndex = 0
-        '
-        'btnOpen
-        '
         Me.btnOpen.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
         Me.btnOpen.Location = New System.Drawing.Point(428, 282)
-        Me.btnOpen.Name = "btnOpen"
         Me.btnOpen.TabIndex = 1
         Me.btnOpen.Text = "&Open"
-        '
-        'btnCancel
-        '
         Me.btnCancel.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
         Me.btnCancel.Location = New System.Drawing.Point(509, 282)
-        Me.btnCancel.Name = "btnCancel"
         Me.btnCancel.TabIndex = 2
         Me.btnCancel.Text = "Cancel"
-        '
-        'OleDbConNewApps
-        '
         Me.OleDbConNewApps.ConnectionString = My.Settings.newappsConnectionString
-        '
-        'OleDbDaNewApps
-        '
         Me.OleDbDaNewApps.SelectCommand = Me.OleDbSelectCommand1
-        '
-        'OleDbSelectCommand1
-        '
         Me.OleDbSelectCommand1.Connection = Me.OleDbConNewApps
-        '
-        'frmDataBaseOpen
-        '
         Me.ClientSize = New System.Drawing.Size(592, 315)
         Me.Controls.Add(Me.DataGrid1)
         Me.Controls.Add(Me.btnOpen)
         Me.Controls.Add(Me.btnCancel)
         Me.MinimizeBox = False
-        Me.Name = "frmDataBaseOpen"
         Me.ShowInTaskbar = False
         Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterParent
         Me.Text = "Open From Database"

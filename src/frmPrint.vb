@@ -39,22 +39,8 @@ Public Class frmPrint
         Me.docApplication = New System.Drawing.Printing.PrintDocument
         Me.PrintDialog1 = New System.Windows.Forms.PrintDialog
         Me.PrintPreviewDialog1 = New System.Windows.Forms.PrintPreviewDialog
-        '
-        'docApplication
-        '
         Me.docApplication.DocumentName = "Vortex Meter Sizing"
-        '
-        'PrintDialog1
-        '
         Me.PrintDialog1.Document = Me.docApplication
-        '
-        'PrintPreviewDialog1
-        '
-        Me.PrintPreviewDialog1.Name = "PrintPreviewDialog1"
-        '
-        'frmPrint
-        '
-        Me.Name = "frmPrint"
         Me.Text = "Print"
 
     End Sub

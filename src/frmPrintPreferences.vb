@@ -49,56 +49,29 @@ Public Class frmPrintPreferences
         Me.btnCancel = New System.Windows.Forms.Button
         Me.gbHeader.SuspendLayout()
         Me.SuspendLayout()
-        '
-        'gbHeader
-        '
         Me.gbHeader.Controls.Add(Me.txtHeaderLine1)
         Me.gbHeader.Controls.Add(Me.txtHeaderLine2)
         Me.gbHeader.Controls.Add(Me.txtHeaderLine3)
         Me.gbHeader.Location = New System.Drawing.Point(8, 8)
-        Me.gbHeader.Name = "gbHeader"
         Me.gbHeader.Size = New System.Drawing.Size(376, 104)
         Me.gbHeader.TabIndex = 0
         Me.gbHeader.TabStop = False
         Me.gbHeader.Text = "Print Header"
-        '
-        'txtHeaderLine1
-        '
         Me.txtHeaderLine1.Location = New System.Drawing.Point(8, 20)
-        Me.txtHeaderLine1.Name = "txtHeaderLine1"
         Me.txtHeaderLine1.Size = New System.Drawing.Size(360, 20)
         Me.txtHeaderLine1.TabIndex = 0
-        '
-        'txtHeaderLine2
-        '
         Me.txtHeaderLine2.Location = New System.Drawing.Point(8, 46)
-        Me.txtHeaderLine2.Name = "txtHeaderLine2"
         Me.txtHeaderLine2.Size = New System.Drawing.Size(360, 20)
         Me.txtHeaderLine2.TabIndex = 1
-        '
-        'txtHeaderLine3
-        '
         Me.txtHeaderLine3.Location = New System.Drawing.Point(8, 72)
-        Me.txtHeaderLine3.Name = "txtHeaderLine3"
         Me.txtHeaderLine3.Size = New System.Drawing.Size(360, 20)
         Me.txtHeaderLine3.TabIndex = 2
-        '
-        'btnOK
-        '
         Me.btnOK.Location = New System.Drawing.Point(228, 122)
-        Me.btnOK.Name = "btnOK"
         Me.btnOK.TabIndex = 1
         Me.btnOK.Text = "OK"
-        '
-        'btnCancel
-        '
         Me.btnCancel.Location = New System.Drawing.Point(309, 122)
-        Me.btnCancel.Name = "btnCancel"
         Me.btnCancel.TabIndex = 2
         Me.btnCancel.Text = "Cancel"
-        '
-        'frmPrintPreferences
-        '
         Me.ClientSize = New System.Drawing.Size(392, 155)
         Me.Controls.Add(Me.gbHeader)
         Me.Controls.Add(Me.btnOK)
@@ -106,7 +79,6 @@ Public Class frmPrintPreferences
         Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.FixedDialog
         Me.MaximizeBox = False
         Me.MinimizeBox = False
-        Me.Name = "frmPrintPreferences"
         Me.ShowInTaskbar = False
         Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterParent
         Me.Text = "Print Preferences"
