@@ -476,8 +476,8 @@ Public Class frmApplication
         Dim iIndex As Integer
         Dim cConditions() As clsProcessCondition = Conditions()
         For iIndex = 0 To 2
-            txtDensitys(iIndex).Text = Format(cConditions(iIndex).DensityValue, "0.0####") & " " & cConditions(iIndex).DensityUnit
-            txtViscositys(iIndex).Text = Format(cConditions(iIndex).ViscosityValue, "0.0####") & " " & cConditions(iIndex).ViscosityUnit
+            txtDensitys(iIndex).Text = Format(cConditions(iIndex).DensityValue, "0.0##") & " " & cConditions(iIndex).DensityUnit
+            txtViscositys(iIndex).Text = Format(cConditions(iIndex).ViscosityValue, "0.0##") & " " & cConditions(iIndex).ViscosityUnit
         Next
     End Sub
 
@@ -705,6 +705,7 @@ Public Class frmApplication
 
         Dim fmSpecify As frmSpecifyMeter
         Dim cMeter As clsSpecifiedMeter
+        Dim bChanged As Boolean
 
         If colSpecifiedMeters Is Nothing OrElse colSpecifiedMeters.Count = 0 Then
             MsgBox("No meter has been specified for this application.", MsgBoxStyle.Information, "Specified Meters")
@@ -714,7 +715,10 @@ Public Class frmApplication
         For Each cMeter In colSpecifiedMeters
             fmSpecify.RemoveAvailableAccessories(cMeter)
         Next
+        ' SetupSpecifiedMeter loads the meter as unchanged; the main window's own edits stay marked.
+        bChanged = bApplicationChangesMade
         fmSpecify.SetupSpecifiedMeter(CType(colSpecifiedMeters(1), clsSpecifiedMeter))
+        bApplicationChangesMade = bChanged
         ShowSpecifyMeter(fmSpecify)
 
     End Sub
@@ -753,7 +757,10 @@ Public Class frmApplication
         TakeFields()
         fmSpecify.StoreToDatabase()
         fmSpecify.Dispose()
+        ' The name asked for by the store is shown, not taken as an edit.
+        bLoading = True
         txtApplicationName.Text = cApplication.ApplicationName
+        bLoading = False
         If Not bApplicationChangesMade Then
             btnDatabaseStore.Enabled = False
             ToolBar1.Buttons(6).Enabled = False

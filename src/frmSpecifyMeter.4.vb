@@ -224,7 +224,7 @@ Partial Public Class frmSpecifyMeter
         End If
 
         ' Get the order code and description of the highlighted row in the available accessories
-        dsSelectedAccessories = cCurrentlySpecifiedMeter.SelectedAccessories
+        dsSelectedAccessories = cCurrentlySpecifiedMeter.SelectedAccessories.Copy
         dsAvailableAccessories = cCurrentlySpecifiedMeter.AvailableAccessories
 
         drCurrent = dsSelectedAccessories.Tables(0).NewRow

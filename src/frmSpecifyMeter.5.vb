@@ -454,6 +454,7 @@ Partial Public Class frmSpecifyMeter
 	
 	'If we are editing text, change the flags
 	Private Sub txtM23TagNumber_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtM23TagNumber.TextChanged
+		cCurrentlySpecifiedMeter.TagNumber = txtM23TagNumber.Text
 		bApplicationChangesMade = True
 		btnDatabaseStore.Enabled = True
 		ToolBar1.Buttons(6).Enabled = True
@@ -527,6 +528,7 @@ Partial Public Class frmSpecifyMeter
 	End Sub
 	'if we are editing text, change the flags
 	Private Sub txtM22TagNumber_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtM22TagNumber.TextChanged
+		cCurrentlySpecifiedMeter.TagNumber = txtM22TagNumber.Text
 		bApplicationChangesMade = True
 		btnDatabaseStore.Enabled = True
 		ToolBar1.Buttons(6).Enabled = True
