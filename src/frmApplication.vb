@@ -573,8 +573,9 @@ Public Class frmApplication
                     Format(.MinimumVelocity, cDefaults.VelocityDisplayDigitsFormat) & " " & .MinimumVelocityUnit, _
                     Format(.NominalVelocity, cDefaults.VelocityDisplayDigitsFormat) & " " & .NominalVelocityUnit, _
                     Format(.MaximumVelocity, cDefaults.VelocityDisplayDigitsFormat) & " " & .MaximumVelocityUnit, _
-                    String.Join(" ", New String() {.MinFlowWarning, .MaxFlowWarning, .PressureDropWarning, .MinReyWarning, _
-                        .MaxReyWarning, .MinVelocityWarning, .NomVelocityWarning, .MaxVelocityWarning}).Trim())
+                    String.Join("; ", Array.FindAll(New String() {.MinFlowWarning, .MaxFlowWarning, .PressureDropWarning, _
+                        .MinReyWarning, .MaxReyWarning, .MinVelocityWarning, .NomVelocityWarning, .MaxVelocityWarning}, _
+                        Function(sWarning As String) sWarning <> "")))
             End With
         Next
 

@@ -196,7 +196,7 @@ Public Class MainWindowTests
             "In-line 3-inch No 20.59 gal/min", "Insertion 2 Yes 10.46 gal/min"}, sMeters)
         Assert.Equal(62.301, Val(frmMain.txtDensityMax.Text), 3)
         Assert.EndsWith(" lb/ft^3", frmMain.txtDensityMax.Text)
-        Assert.Matches("^Below Meter Minimum Flow +Velocity Low$", CStr(frmMain.dgvSizedMeters.Rows(2).Cells(11).Value))
+        Assert.Equal("Below Meter Minimum Flow; Velocity Low", CStr(frmMain.dgvSizedMeters.Rows(2).Cells(11).Value))
 
         With frmMain
             .cboFluidType.Text = "Other Gas"

@@ -151,16 +151,20 @@ Public Class SizingTests
         Dim sResult As String = Nothing
         Dim thCheck As New Threading.Thread(Sub() sResult = TestProcessConnection(cSpec, ""))
         thCheck.SetApartmentState(Threading.ApartmentState.STA)
+        Dim dtEnd As Date = Now.AddSeconds(10)
+        Dim iBoxes As Integer = 0
         thCheck.Start()
         While thCheck.IsAlive
-            If Application.OpenForms.Count > 0 AndAlso Application.OpenForms(0).IsHandleCreated Then
-                Dim fmBox As Form = Application.OpenForms(0)
+            Assert.True(Now < dtEnd, "The check did not end")
+            If Application.OpenForms.Count > 0 AndAlso Application.OpenForms(Application.OpenForms.Count - 1).IsHandleCreated Then
+                Dim fmBox As Form = Application.OpenForms(Application.OpenForms.Count - 1)
                 fmBox.Invoke(Sub() fmBox.Close())
-                BoxesShown = BoxesShown + 1
+                iBoxes = iBoxes + 1
             End If
             thCheck.Join(100)
         End While
         sWarning = sResult
+        Return iBoxes
     End Function
 
     <Fact>
