@@ -14,10 +14,7 @@ Public Class clsDefaults
     Public Property FlowTimeUnit As String = "min"
     Public Property PressureUnit As String = "psi-G"
     Public Property TemperatureUnit As String = "deg F"
-    Public Property LengthUnit As String = "in"
     Public Property VelocityUnit As String = "ft/sec"
-    Public Property DensityUnit As String = "lb/ft^3"
-    Public Property ViscosityUnit As String = "cP"
     Public Property HeaderLine1 As String = ""
     Public Property HeaderLine2 As String = ""
     Public Property HeaderLine3 As String = ""
@@ -28,7 +25,7 @@ Public Class clsDefaults
     Private ReadOnly sColumns() As String = {"VolumeDisplayDigitsFormat", "MassDisplayDigitsFormat", _
         "PressureDisplayDigitsFormat", "UnitlessDisplayDigitsFormat", "VelocityDisplayDigitsFormat", _
         "LengthDisplayDigitsFormat", "FlowVolumeUnit", "FlowMassUnit", "FlowTimeUnit", "PressureUnit", _
-        "TemperatureUnit", "LengthUnit", "VelocityUnit", "DensityUnit", "ViscosityUnit", _
+        "TemperatureUnit", "VelocityUnit", _
         "HeaderLine1", "HeaderLine2", "HeaderLine3"}
 
     Public Sub GetDefaults()

@@ -47,6 +47,7 @@ Public Class frmApplication
     Friend WithEvents ToolBarButton2 As System.Windows.Forms.ToolBarButton
     Friend WithEvents tbLoad As System.Windows.Forms.ToolBarButton
     Friend WithEvents tbStore As System.Windows.Forms.ToolBarButton
+    Friend WithEvents tbCustomer As System.Windows.Forms.ToolBarButton
     Friend WithEvents Timer1 As System.Windows.Forms.Timer
     Friend WithEvents gbApplication As System.Windows.Forms.GroupBox
     Friend WithEvents txtApplicationName As System.Windows.Forms.TextBox
@@ -103,6 +104,7 @@ Public Class frmApplication
         Me.ToolBarButton2 = New ToolBarButton
         Me.tbLoad = New ToolBarButton
         Me.tbStore = New ToolBarButton
+        Me.tbCustomer = New ToolBarButton
         Me.Timer1 = New Timer(Me.components)
         Me.gbApplication = New GroupBox
         Me.txtApplicationName = New TextBox
@@ -150,7 +152,8 @@ Public Class frmApplication
         Me.SaveFileDialog1 = New SaveFileDialog
         Me.SuspendLayout()
         '
-        'ToolBar1: the first seven buttons of frmSpecifyMeter's toolbar, in the same order.
+        'ToolBar1: the first seven buttons of frmSpecifyMeter's toolbar, in the same order, then
+        'Customer, which adds a new customer.
         '
         Me.ToolBarButton1.Style = ToolBarButtonStyle.Separator
         Me.tbNew.Text = "New"
@@ -165,9 +168,10 @@ Public Class frmApplication
         Me.tbStore.Text = "Store"
         Me.tbStore.Tag = "DatabaseStore"
         Me.tbStore.Enabled = False
+        Me.tbCustomer.Text = "Customer"
+        Me.tbCustomer.Tag = "Customer"
         Me.ToolBar1.Buttons.AddRange(New ToolBarButton() {Me.ToolBarButton1, Me.tbNew, Me.tbOpen, Me.tbSave, _
-            Me.ToolBarButton2, Me.tbLoad, Me.tbStore})
-        Me.ToolBar1.ButtonSize = New Size(56, 22)
+            Me.ToolBarButton2, Me.tbLoad, Me.tbStore, Me.tbCustomer})
         Me.ToolBar1.ShowToolTips = True
         Me.ToolBar1.TextAlign = ToolBarTextAlign.Right
         '
@@ -725,11 +729,12 @@ Public Class frmApplication
     End Sub
 
     ''' <summary>
-    ''' Shows frmSpecifyMeter; when it closed after loading an application from the database, shows
-    ''' that application and its stored meters.
+    ''' Shows frmSpecifyMeter, then the name that a store there asked for; when it closed after
+    ''' loading an application from the database, shows that application and its stored meters.
     ''' </summary>
     Private Sub ShowSpecifyMeter(ByVal fmSpecify As frmSpecifyMeter)
         fmSpecify.ShowDialog()
+        ShowApplicationName()
         If fmSpecify.btnDatabaseLoad.DialogResult = DialogResult.OK Then
             ShowLoadedApplication()
         End If
@@ -758,14 +763,20 @@ Public Class frmApplication
         TakeFields()
         fmSpecify.StoreToDatabase()
         fmSpecify.Dispose()
-        ' The name asked for by the store is shown, not taken as an edit.
-        bLoading = True
-        txtApplicationName.Text = cApplication.ApplicationName
-        bLoading = False
+        ShowApplicationName()
         If Not bApplicationChangesMade Then
             btnDatabaseStore.Enabled = False
             ToolBar1.Buttons(6).Enabled = False
         End If
+    End Sub
+
+    ''' <summary>
+    ''' The name asked for by a store is shown, not taken as an edit.
+    ''' </summary>
+    Private Sub ShowApplicationName()
+        bLoading = True
+        txtApplicationName.Text = cApplication.ApplicationName
+        bLoading = False
     End Sub
 
     Private Sub ToolBar1_ButtonClick(ByVal sender As Object, ByVal e As System.Windows.Forms.ToolBarButtonClickEventArgs) Handles ToolBar1.ButtonClick
@@ -804,6 +815,8 @@ Public Class frmApplication
                 fmSpecify.Dispose()
             Case "DatabaseStore"
                 StoreApplication()
+            Case "Customer"
+                ShowCustomerInformation(0)
         End Select
 
     End Sub

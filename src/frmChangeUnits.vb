@@ -1,6 +1,6 @@
 ''' <summary>
-''' Picks the user's unit of each quantity the program shows from the units database; OK keeps the
-''' choice in cDefaults and defaults.mdb.
+''' Picks the user's units of flow, pressure, temperature and velocity from the units database; OK
+''' keeps the choice in cDefaults and defaults.mdb.
 ''' </summary>
 Public Class frmChangeUnits
     Inherits System.Windows.Forms.Form
@@ -19,7 +19,7 @@ Public Class frmChangeUnits
         'List the units of each quantity and select the one in use.
         '-----------------------------------------------------------
         cboUnits = New ComboBox() {cboFlowVolumeUnit, cboFlowMassUnit, cboFlowTimeUnit, cboPressureUnit, _
-            cboTemperatureUnit, cboLengthUnit, cboVelocityUnit, cboDensityUnit, cboViscosityUnit}
+            cboTemperatureUnit, cboVelocityUnit}
         For i = 0 To cboUnits.Length - 1
             For Each drUnit In dsgDataSetUnits.Tables(UnitTables(i)).Rows
                 cboUnits(i).Items.Add(CStr(drUnit("abbrv")))
@@ -55,14 +55,8 @@ Public Class frmChangeUnits
     Friend WithEvents cboPressureUnit As System.Windows.Forms.ComboBox
     Friend WithEvents lblTemperatureUnit As System.Windows.Forms.Label
     Friend WithEvents cboTemperatureUnit As System.Windows.Forms.ComboBox
-    Friend WithEvents lblLengthUnit As System.Windows.Forms.Label
-    Friend WithEvents cboLengthUnit As System.Windows.Forms.ComboBox
     Friend WithEvents lblVelocityUnit As System.Windows.Forms.Label
     Friend WithEvents cboVelocityUnit As System.Windows.Forms.ComboBox
-    Friend WithEvents lblDensityUnit As System.Windows.Forms.Label
-    Friend WithEvents cboDensityUnit As System.Windows.Forms.ComboBox
-    Friend WithEvents lblViscosityUnit As System.Windows.Forms.Label
-    Friend WithEvents cboViscosityUnit As System.Windows.Forms.ComboBox
     Friend WithEvents btnOK As System.Windows.Forms.Button
     Friend WithEvents btnCancel As System.Windows.Forms.Button
     <System.Diagnostics.DebuggerStepThrough()> Private Sub InitializeComponent()
@@ -76,14 +70,8 @@ Public Class frmChangeUnits
         Me.cboPressureUnit = New System.Windows.Forms.ComboBox
         Me.lblTemperatureUnit = New System.Windows.Forms.Label
         Me.cboTemperatureUnit = New System.Windows.Forms.ComboBox
-        Me.lblLengthUnit = New System.Windows.Forms.Label
-        Me.cboLengthUnit = New System.Windows.Forms.ComboBox
         Me.lblVelocityUnit = New System.Windows.Forms.Label
         Me.cboVelocityUnit = New System.Windows.Forms.ComboBox
-        Me.lblDensityUnit = New System.Windows.Forms.Label
-        Me.cboDensityUnit = New System.Windows.Forms.ComboBox
-        Me.lblViscosityUnit = New System.Windows.Forms.Label
-        Me.cboViscosityUnit = New System.Windows.Forms.ComboBox
         Me.btnOK = New System.Windows.Forms.Button
         Me.btnCancel = New System.Windows.Forms.Button
         Me.SuspendLayout()
@@ -122,41 +110,20 @@ Public Class frmChangeUnits
         Me.cboTemperatureUnit.Location = New System.Drawing.Point(108, 120)
         Me.cboTemperatureUnit.Size = New System.Drawing.Size(130, 21)
         Me.cboTemperatureUnit.TabIndex = 4
-        Me.lblLengthUnit.Location = New System.Drawing.Point(12, 150)
-        Me.lblLengthUnit.Size = New System.Drawing.Size(90, 16)
-        Me.lblLengthUnit.Text = "Length"
-        Me.cboLengthUnit.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
-        Me.cboLengthUnit.Location = New System.Drawing.Point(108, 147)
-        Me.cboLengthUnit.Size = New System.Drawing.Size(130, 21)
-        Me.cboLengthUnit.TabIndex = 5
-        Me.lblVelocityUnit.Location = New System.Drawing.Point(12, 177)
+        Me.lblVelocityUnit.Location = New System.Drawing.Point(12, 150)
         Me.lblVelocityUnit.Size = New System.Drawing.Size(90, 16)
         Me.lblVelocityUnit.Text = "Velocity"
         Me.cboVelocityUnit.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
-        Me.cboVelocityUnit.Location = New System.Drawing.Point(108, 174)
+        Me.cboVelocityUnit.Location = New System.Drawing.Point(108, 147)
         Me.cboVelocityUnit.Size = New System.Drawing.Size(130, 21)
-        Me.cboVelocityUnit.TabIndex = 6
-        Me.lblDensityUnit.Location = New System.Drawing.Point(12, 204)
-        Me.lblDensityUnit.Size = New System.Drawing.Size(90, 16)
-        Me.lblDensityUnit.Text = "Density"
-        Me.cboDensityUnit.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
-        Me.cboDensityUnit.Location = New System.Drawing.Point(108, 201)
-        Me.cboDensityUnit.Size = New System.Drawing.Size(130, 21)
-        Me.cboDensityUnit.TabIndex = 7
-        Me.lblViscosityUnit.Location = New System.Drawing.Point(12, 231)
-        Me.lblViscosityUnit.Size = New System.Drawing.Size(90, 16)
-        Me.lblViscosityUnit.Text = "Viscosity"
-        Me.cboViscosityUnit.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
-        Me.cboViscosityUnit.Location = New System.Drawing.Point(108, 228)
-        Me.cboViscosityUnit.Size = New System.Drawing.Size(130, 21)
-        Me.cboViscosityUnit.TabIndex = 8
-        Me.btnOK.Location = New System.Drawing.Point(82, 263)
-        Me.btnOK.TabIndex = 9
+        Me.cboVelocityUnit.TabIndex = 5
+        Me.btnOK.Location = New System.Drawing.Point(82, 182)
+        Me.btnOK.TabIndex = 6
         Me.btnOK.Text = "OK"
-        Me.btnCancel.Location = New System.Drawing.Point(163, 263)
-        Me.btnCancel.TabIndex = 10
+        Me.btnCancel.Location = New System.Drawing.Point(163, 182)
+        Me.btnCancel.TabIndex = 7
         Me.btnCancel.Text = "Cancel"
-        Me.ClientSize = New System.Drawing.Size(250, 296)
+        Me.ClientSize = New System.Drawing.Size(250, 215)
         Me.Controls.Add(Me.lblFlowVolumeUnit)
         Me.Controls.Add(Me.cboFlowVolumeUnit)
         Me.Controls.Add(Me.lblFlowMassUnit)
@@ -167,14 +134,8 @@ Public Class frmChangeUnits
         Me.Controls.Add(Me.cboPressureUnit)
         Me.Controls.Add(Me.lblTemperatureUnit)
         Me.Controls.Add(Me.cboTemperatureUnit)
-        Me.Controls.Add(Me.lblLengthUnit)
-        Me.Controls.Add(Me.cboLengthUnit)
         Me.Controls.Add(Me.lblVelocityUnit)
         Me.Controls.Add(Me.cboVelocityUnit)
-        Me.Controls.Add(Me.lblDensityUnit)
-        Me.Controls.Add(Me.cboDensityUnit)
-        Me.Controls.Add(Me.lblViscosityUnit)
-        Me.Controls.Add(Me.cboViscosityUnit)
         Me.Controls.Add(Me.btnOK)
         Me.Controls.Add(Me.btnCancel)
         Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.FixedDialog
@@ -196,7 +157,7 @@ Public Class frmChangeUnits
     ''' </summary>
     Private cboUnits() As ComboBox
     Private ReadOnly sDefaults() As String = {"FlowVolumeUnit", "FlowMassUnit", "FlowTimeUnit", "PressureUnit", _
-        "TemperatureUnit", "LengthUnit", "VelocityUnit", "DensityUnit", "ViscosityUnit"}
+        "TemperatureUnit", "VelocityUnit"}
 #End Region
 
     ''' <summary>

@@ -20,6 +20,9 @@ Public Class frmDataBaseOpen
             "Application", dsAppOpenOnly)
         GetSpecifiedTableData(OleDbConNewApps, OleDbDaNewApps, "Customer", "ORDER BY CustomerIndex", _
             "Customer", dsDataSetCustomer)
+        ' Under Mono a DataGrid that takes the focus on an empty list that allows new rows fails.
+        dsAppOpenOnly.Application.DefaultView.AllowNew = False
+        dsDataSetCustomer.Customer.DefaultView.AllowNew = False
 
     End Sub
 

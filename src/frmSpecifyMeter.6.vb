@@ -254,15 +254,15 @@ Partial Class frmSpecifyMeter
     End Sub
 
     ''' <summary>
-    ''' Keys are the 1-based position at insertion, so with two meters already stored the new one
-    ''' gets key "3". Collection.Add throws an ArgumentException when the key already exists.
+    ''' Adds the meter at the end, without a key: the collection is read by position, and a key
+    ''' made from the count would repeat one still held after a meter is deleted.
     ''' </summary>
     Sub AddToCollection()
 
         'Inserts the meter data into the collection.
         '-------------------------------------------
         iMeterIndex = colSpecifiedMeters.Count + 1
-        colSpecifiedMeters.Add(cCurrentlySpecifiedMeter, CStr(iMeterIndex), , )
+        colSpecifiedMeters.Add(cCurrentlySpecifiedMeter)
 
         'Set true if changes have been made to the application.
         '------------------------------------------------------

@@ -1506,6 +1506,17 @@ Partial Public Class frmSpecifyMeter
     Friend WithEvents OleDbDeleteCommand11 As System.Data.OleDb.OleDbCommand
     Friend WithEvents txtM22Material As System.Windows.Forms.TextBox
 
+    ''' <summary>
+    ''' The accessory grids offer no new row: under Mono a DataGrid that takes the focus on an empty
+    ''' list that allows new rows fails. The handlers that change the lists bind fresh tables; the
+    ''' grids start with none.
+    ''' </summary>
+    Private Sub dgAccessories_DataSourceChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles _
+            dgSelectedAccessories.DataSourceChanged, dgAvailableAccessories.DataSourceChanged
+        Dim dtAccessories As DataTable = TryCast(CType(sender, DataGrid).DataSource, DataTable)
+        If Not dtAccessories Is Nothing Then dtAccessories.DefaultView.AllowNew = False
+    End Sub
+
 #Region " Edit Menu "
 
     ''' <summary>

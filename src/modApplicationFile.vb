@@ -13,7 +13,8 @@ Module modApplicationFile
 
     Private ReadOnly ApplicationKeys() As String = {"ApplicationIndex", "ApplicationName", _
         "ApplicationFluidType", "ApplicationFluid"}
-    Private ReadOnly CustomerKeys() As String = {"CustomerIndex", "CompanyName"}
+    Private ReadOnly CustomerKeys() As String = {"CustomerIndex", "CompanyName", "ContactName", "Address", _
+        "City", "State", "PostalCode", "Country", "Phone", "Fax", "Email"}
     Private ReadOnly PipeKeys() As String = {"ApplicationPipeType", "ApplicationPipeOD", _
         "ApplicationPipeSchedule", "DIN_Number", "PipeInsideDiameter", "ApplicationPipeUnits"}
     Private ReadOnly ConditionKeys() As String = {"FlowRateValue", "FlowRateUnit", "FlowRateTime", _
@@ -22,7 +23,7 @@ Module modApplicationFile
     Private ReadOnly AccessoryKeys() As String = {"Qty", "OrderCode", "description"}
 
     ''' <summary>
-    ''' Writes cApplication, its customer's index and name, the fluid's own properties and
+    ''' Writes cApplication, its customer, the fluid's own properties and
     ''' colSpecifiedMeters to sFileName.
     ''' </summary>
     Public Sub StoreApplicationData(ByVal sFileName As String)

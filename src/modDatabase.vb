@@ -4,10 +4,11 @@
 Module modDatabase
 
     ''' <summary>
-    ''' The unit tables of units.mdb, kept under the same names in dsgDataSetUnits.
+    ''' The unit tables of units.mdb, kept under the same names in dsgDataSetUnits; the first six
+    ''' are those of the user's units (frmChangeUnits).
     ''' </summary>
     Public ReadOnly UnitTables() As String = {"volume", "mass", "time", "pressure", "temperature", _
-        "length", "velocity", "density", "viscosity"}
+        "velocity", "length", "density", "viscosity"}
 
     ''' <summary>
     ''' Fills table sDataTableName of dsDataSet with the rows of sTable that sClause picks,

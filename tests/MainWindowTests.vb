@@ -337,6 +337,8 @@ Public Class MainWindowTests
         EnterWater()
         Specify("2-inch", Sub(f)
             f.TabControl1.SelectedTab = f.tpAccessories
+            ' The focus in an empty grid does nothing.
+            f.dgSelectedAccessories.Focus()
             Assert.Equal("CBL25 CBL50 MB CAL SWK", Accessories(Meter(1).AvailableAccessories, "ordercode"))
             f.dgAvailableAccessories.CurrentRowIndex = 2
             f.btnAdd.PerformClick()
@@ -348,6 +350,8 @@ Public Class MainWindowTests
             f.btnDecrement.PerformClick()
             Assert.Equal("1 MB", Accessories(Meter(1).SelectedAccessories, "Qty", "OrderCode"))
             f.btnRemoveAll.PerformClick()
+            f.dgAvailableAccessories.Focus()
+            f.dgSelectedAccessories.Focus()
             Assert.Equal("", Accessories(Meter(1).SelectedAccessories, "Qty", "OrderCode"))
             Assert.Equal("CBL25 CBL50 CAL SWK MB", Accessories(Meter(1).AvailableAccessories, "ordercode"))
             Assert.True(f.btnDatabaseStore.Enabled)
@@ -383,11 +387,18 @@ Public Class MainWindowTests
                 sSteps.Add(Join(f.StatusBar1.Panels(0).Text, Code(f).Substring(6, 3), f.txtSerialNumber.Text, _
                     f.txtSpecialNotes.Text, f.btnPrevious.Enabled, f.btnNext.Enabled))
             Next
-            f.btnDelete.PerformClick()
-            Assert.False(f.Visible)
+            f.btnClose.PerformClick()
         End Sub)
         Assert.Equal(New String() {"1 of 2 20S SN 2-inch Notes 2-inch False True", "2 of 2 15S SN 1.5-inch Notes 1.5-inch True False", _
             "1 of 2 20S SN 2-inch Notes 2-inch False True", "1 of 1 15S SN 1.5-inch Notes 1.5-inch False False"}, sSteps)
+        ' A meter specified after the first was deleted comes after the one left.
+        Specify("3-inch", Sub(f) f.btnClose.PerformClick())
+        Assert.Equal("15S 30S", Join(Meter(1).ProbeLength_MeterSize, Meter(2).ProbeLength_MeterSize))
+        SpecifiedMeters(Sub(f)
+            f.btnDelete.PerformClick()
+            f.btnDelete.PerformClick()
+            Assert.False(f.Visible)
+        End Sub)
         Assert.Equal(0, colSpecifiedMeters.Count)
     End Sub
 
@@ -431,12 +442,12 @@ Public Class MainWindowTests
 
     <Fact>
     Public Sub AnApplicationIsStoredToAndLoadedFromTheDatabaseWithItsCustomer()
-        Dim sShown As Collections.Generic.List(Of String)
+        Dim sShown As Collections.Generic.List(Of String) = Nothing
         Dim iIndex As Integer
-        Execute(Settings.newappsConnectionString, "INSERT INTO Customer VALUES (701, 'Window Co', 'Ann Lee', '', '', '', '', '', " & _
-            "'555-0170', '', '')")
+        ' On a new database the open list shows empty and Cancel closes it.
+        IO.File.Delete(IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Databases", "newapps.mdb"))
+        Answer(Sub() ClickToolBar(frmMain.ToolBar1, 5), Reply("Cancel"))
         EnterWater()
-        Specify("2-inch", Sub(f) f.btnClose.PerformClick())
         frmMain.txtApplicationName.Text = ""
 
         ' The name is asked for; an empty one stores nothing.
@@ -445,12 +456,30 @@ Public Class MainWindowTests
         Assert.Contains("Cannot save application data without an Application Name", sShown(1))
         Assert.Equal("0 True", Join(cApplication.ApplicationIndex, frmMain.btnDatabaseStore.Enabled))
 
-        ' Then a customer, picked from the stored ones.
-        sShown = Answer(Sub() ClickToolBar(frmMain.ToolBar1, 6), Reply("OK", "Window water"), Reply("Yes"), OpenRow("CustomerIndex", 701))
+        ' Stored from the Specify Meter window: the customer list is empty, so none is associated; the
+        ' name given shows in the main window.
+        Specify("2-inch", Sub(f)
+            sShown = Answer(Sub() f.btnDatabaseStore.PerformClick(), Reply("OK", "Window water"), Reply("Yes"), Reply("Cancel"))
+            f.btnClose.PerformClick()
+        End Sub)
         Assert.Contains("Associate a customer?", sShown(1))
         iIndex = cApplication.ApplicationIndex
         Assert.True(iIndex > 0)
-        Assert.Equal("Window water Window Co False", Join(frmMain.txtApplicationName.Text, cCustomer.CompanyName, frmMain.btnDatabaseStore.Enabled))
+        Assert.Equal("Window water ", Join(frmMain.txtApplicationName.Text, cCustomer.CompanyName))
+
+        ' Two customers added from the main window; the one saved last is the application's.
+        For Each sCompany As String In New String() {"First Co", "Window Co"}
+            Answer(Sub() ClickToolBar(frmMain.ToolBar1, 7), Sub(frmWindow)
+                Dim frmCust As frmCustomer = CType(frmWindow, frmCustomer)
+                Assert.Equal("", frmCust.txtCompanyName.Text)
+                frmCust.txtCompanyName.Text = sCompany
+                frmCust.btnSave.PerformClick()
+                frmCust.btnClose.PerformClick()
+            End Sub)
+        Next
+        Answer(Sub() frmMain.btnDatabaseStore.PerformClick())
+        Assert.Equal("Window water 2 Window Co False", Join(frmMain.txtApplicationName.Text, cCustomer.CustomerIndex, _
+            cCustomer.CompanyName, frmMain.btnDatabaseStore.Enabled))
 
         ' The customer form shows the application's customer and saves an edit.
         SpecifiedMeters(Sub(f)

@@ -167,15 +167,16 @@ Public Class PersistenceTests
     Public Sub VtaFileIsReadBackAndAnyOtherFileIsRefused()
         Dim sFile As String = IO.Path.GetTempFileName()
         SpecifyApplication()
+        cCustomer.Email = "jo@acme.example"
         Dim cApp As clsApplicationInfo = cApplication
+        Dim cCust As clsCustomer = cCustomer
         Dim colMeters As Collection = colSpecifiedMeters
         StoreApplicationData(sFile)
 
         LoadGlobalData()
         ForgetFluid()
         LoadApplicationData(sFile)
-        Assert.Equal("501", cCustomer.CustomerIndex)
-        Assert.Equal("Acme Gas", cCustomer.CompanyName)
+        AssertSameFields(cCust, cCustomer)
         AssertSameApplication(cApp, colMeters)
 
         IO.File.WriteAllText(sFile, "[Application]" & vbCrLf & "ApplicationName=x")
