@@ -735,6 +735,8 @@ Public Class frmApplication
     Private Sub ShowSpecifyMeter(ByVal fmSpecify As frmSpecifyMeter)
         fmSpecify.ShowDialog()
         ShowApplicationName()
+        btnDatabaseStore.Enabled = bApplicationChangesMade
+        ToolBar1.Buttons(6).Enabled = bApplicationChangesMade
         If fmSpecify.btnDatabaseLoad.DialogResult = DialogResult.OK Then
             ShowLoadedApplication()
         End If
@@ -817,6 +819,8 @@ Public Class frmApplication
                 StoreApplication()
             Case "Customer"
                 ShowCustomerInformation(0)
+                btnDatabaseStore.Enabled = bApplicationChangesMade
+                ToolBar1.Buttons(6).Enabled = bApplicationChangesMade
         End Select
 
     End Sub

@@ -295,6 +295,8 @@ Public Class frmCustomer
         End If
         OleDbConNewApps.Close()
 
+        ' Another customer for the application is a change that the application's store keeps.
+        If cCustomer.CustomerIndex <> cFormCustomer.CustomerIndex Then bApplicationChangesMade = True
         cCustomer = cFormCustomer
 
     End Sub

@@ -100,11 +100,12 @@ Public Class frmDataBaseOpen
 #End Region
 
     ''' <summary>
-    ''' The callers test btnOpen.DialogResult, so it is set here, as btnDatabaseLoad_Click does.
+    ''' The callers test btnOpen.DialogResult, so it is set here, as btnDatabaseLoad_Click does. Under
+    ''' Mono an empty list has CurrentRowIndex 0, not -1: Open on it does what Cancel does.
     ''' </summary>
     Private Sub btnOpen_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnOpen.Click
 
-        btnOpen.DialogResult = System.Windows.Forms.DialogResult.OK
+        If CType(DataGrid1.DataSource, DataTable).Rows.Count > 0 Then btnOpen.DialogResult = System.Windows.Forms.DialogResult.OK
         Me.Close()
 
     End Sub

@@ -272,8 +272,8 @@ Partial Public Class frmSpecifyMeter
         dsAvailableAccessories = cCurrentlySpecifiedMeter.AvailableAccessories
 
         ' Get the quantity of the highlighted row in the selected accessories
-        If Me.dgSelectedAccessories.CurrentRowIndex < 0 Then
-            ' No row is highlighted, so there is nothing to change.
+        If Me.dgSelectedAccessories.CurrentRowIndex < 0 Or dsSelectedAccessories.Tables(0).Rows.Count = 0 Then
+            ' No row is highlighted (Mono gives row 0 on an empty list), so there is nothing to change.
             Exit Sub
         End If
 
@@ -311,7 +311,7 @@ Partial Public Class frmSpecifyMeter
         dsAvailableAccessories = cCurrentlySpecifiedMeter.AvailableAccessories
 
         ' Get the quantity of the highlighted row in the selected accessories
-        If Me.dgSelectedAccessories.CurrentRowIndex >= 0 Then
+        If Me.dgSelectedAccessories.CurrentRowIndex >= 0 And dsSelectedAccessories.Tables(0).Rows.Count > 0 Then
 
             iqty = CInt(dsSelectedAccessories.Tables(0).Rows(Me.dgSelectedAccessories.CurrentRowIndex)("qty"))
             If iqty > 1 Then

@@ -114,7 +114,8 @@ Partial Public Class frmSpecifyMeter
 		LoadApplicationFromDatabase = False
 		
 		' Both conditions are needed: the dialog must end with OK and a row must be selected.
-		' CurrentRowIndex is -1 when the grid has no current row.
+		' CurrentRowIndex is -1 with no current row under .NET; Mono gives 0 on an empty list, where
+		' frmDataBaseOpen gives no OK.
 		If frmOpenDb.btnOpen.DialogResult = System.Windows.Forms.DialogResult.OK And Not frmOpenDb.DataGrid1.CurrentRowIndex = -1 Then
 			LoadApplicationFromDatabase = True
 			' The pipe, process and fluid reads below take ApplicationIndex and ApplicationName

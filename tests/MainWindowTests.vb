@@ -337,8 +337,11 @@ Public Class MainWindowTests
         EnterWater()
         Specify("2-inch", Sub(f)
             f.TabControl1.SelectedTab = f.tpAccessories
-            ' The focus in an empty grid does nothing.
+            ' The focus and Qty + 1 / - 1 in an empty grid do nothing.
             f.dgSelectedAccessories.Focus()
+            f.btnIncrement.PerformClick()
+            f.btnDecrement.PerformClick()
+            Assert.Equal(0, Meter(1).SelectedAccessories.Tables("Accessories").Rows.Count)
             Assert.Equal("CBL25 CBL50 MB CAL SWK", Accessories(Meter(1).AvailableAccessories, "ordercode"))
             f.dgAvailableAccessories.CurrentRowIndex = 2
             f.btnAdd.PerformClick()
@@ -444,9 +447,10 @@ Public Class MainWindowTests
     Public Sub AnApplicationIsStoredToAndLoadedFromTheDatabaseWithItsCustomer()
         Dim sShown As Collections.Generic.List(Of String) = Nothing
         Dim iIndex As Integer
-        ' On a new database the open list shows empty and Cancel closes it.
+        ' On a new database the open list shows empty and Open on it loads nothing.
         IO.File.Delete(IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Databases", "newapps.mdb"))
-        Answer(Sub() ClickToolBar(frmMain.ToolBar1, 5), Reply("Cancel"))
+        Answer(Sub() ClickToolBar(frmMain.ToolBar1, 5), Reply("Open"))
+        Assert.Equal("0 0", Join(cApplication.ApplicationIndex, colSpecifiedMeters.Count))
         EnterWater()
         frmMain.txtApplicationName.Text = ""
 
@@ -456,16 +460,16 @@ Public Class MainWindowTests
         Assert.Contains("Cannot save application data without an Application Name", sShown(1))
         Assert.Equal("0 True", Join(cApplication.ApplicationIndex, frmMain.btnDatabaseStore.Enabled))
 
-        ' Stored from the Specify Meter window: the customer list is empty, so none is associated; the
-        ' name given shows in the main window.
+        ' Stored from the Specify Meter window: Open on the empty customer list associates none; the
+        ' name given shows in the main window, whose Store follows the store.
         Specify("2-inch", Sub(f)
-            sShown = Answer(Sub() f.btnDatabaseStore.PerformClick(), Reply("OK", "Window water"), Reply("Yes"), Reply("Cancel"))
+            sShown = Answer(Sub() f.btnDatabaseStore.PerformClick(), Reply("OK", "Window water"), Reply("Yes"), Reply("Open"))
             f.btnClose.PerformClick()
         End Sub)
         Assert.Contains("Associate a customer?", sShown(1))
         iIndex = cApplication.ApplicationIndex
         Assert.True(iIndex > 0)
-        Assert.Equal("Window water ", Join(frmMain.txtApplicationName.Text, cCustomer.CompanyName))
+        Assert.Equal("Window water  False", Join(frmMain.txtApplicationName.Text, cCustomer.CompanyName, frmMain.btnDatabaseStore.Enabled))
 
         ' Two customers added from the main window; the one saved last is the application's.
         For Each sCompany As String In New String() {"First Co", "Window Co"}
@@ -506,6 +510,9 @@ Public Class MainWindowTests
             Assert.False(f.Visible)
         End Sub)
         Assert.Equal("100 M22 False", Join(frmMain.txtFlowMax.Text, Meter(1).ParentNumber, frmMain.btnDatabaseStore.Enabled))
+        ' A meter specified on the loaded application is unstored.
+        Specify("2-inch", Sub(f) f.btnClose.PerformClick())
+        Assert.Equal("2 True True", Join(colSpecifiedMeters.Count, frmMain.btnDatabaseStore.Enabled, frmMain.ToolBar1.Buttons(6).Enabled))
     End Sub
 
     <Fact>
