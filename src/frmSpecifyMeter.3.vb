@@ -180,7 +180,8 @@ Partial Public Class frmSpecifyMeter
     End Sub
     ''' <summary>
     ''' The meter size code is the size order code followed by the material order code. Each lookup
-    ''' failure is swallowed and leaves the text box as it was.
+    ''' failure is swallowed: a failed size leaves the text box as it was, a failed material leaves
+    ''' the size code alone.
     ''' </summary>
     Private Sub UpdateMaterialSize()
         Dim dv As New DataView
@@ -192,6 +193,8 @@ Partial Public Class frmSpecifyMeter
             txtM22MeterSize.Text = dv(foundRow).Item("ordercode")
             txtM22MeterSize.Text = txtM22MeterSize.Text
         Catch
+            dv.Dispose()
+            Exit Sub
         End Try
         Try
             dv.Table = dsDataSetM22Features.Tables("Material")
@@ -282,8 +285,8 @@ Partial Public Class frmSpecifyMeter
                 cboM22OutputSignal.Text = dv(foundRow).Item("description")
             End If
         Else
-            ' For fluid V only these two descriptions map to an order code (1AM and 1AH), which is
-            ' why the lookup here is by order code rather than by description.
+            ' For fluid V these two descriptions map to an order code (1AM and 1AH), which is
+            ' why the lookup here is by order code; any other text is looked up by description.
             If txtM22ProcessFluid.Text = "V" Then
                 dv.Sort = "OrderCode ASC"
                 If cboM22OutputSignal.Text = "One analog output (4-20 mA), one pulse, MODBUS" Then
@@ -291,7 +294,8 @@ Partial Public Class frmSpecifyMeter
                 ElseIf cboM22OutputSignal.Text = "One analog output (4-20 mA), one pulse, HART" Then
                     foundRow = dv.Find("1AH")
                 Else
-                    foundRow = -1
+                    dv.Sort = "description ASC"
+                    foundRow = dv.Find(cboM22OutputSignal.Text)
                 End If
             Else
                 dv.Sort = "description ASC"

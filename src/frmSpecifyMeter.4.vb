@@ -52,13 +52,15 @@ Partial Public Class frmSpecifyMeter
                 dv.Sort = "OrderCode ASC"
 
                 ' With V service the descriptions are not unique in the table, so the two known
-                ' texts are mapped to order codes and looked up by code.
+                ' texts are mapped to order codes and looked up by code; any other text by its
+                ' description.
                 If (cboM23OutputSignal.Text = "One analog output (4-20 mA), one pulse, MODBUS") Then
                     irow = dv.Find("1AM")
                 ElseIf (cboM23OutputSignal.Text = "One analog output (4-20 mA), one pulse, HART") Then
                     irow = dv.Find("1AH")
                 Else
-                    irow = -1
+                    dv.Sort = "description ASC"
+                    irow = dv.Find(cboM23OutputSignal.Text)
                 End If
             Else
                 ' Outside V service the sort is by description, so the combo text itself is the
@@ -537,7 +539,7 @@ Partial Public Class frmSpecifyMeter
         dv.Sort = "abbrv ASC"
         j = dv.Find(cApplication.cProcessCondMin.FlowRateUnit)
 
-        If j = 0 Then
+        If j = -1 Then
 
             MinFlowList(1) = Format(cMeter.MeterMinimumFlow, cDefaults.VolumeDisplayDigitsFormat.ToString) & " " & cMeter.MeterMinimumFlowUnit
         Else
@@ -548,7 +550,7 @@ Partial Public Class frmSpecifyMeter
         dv.Sort = "abbrv ASC"
         j = dv.Find(cApplication.cProcessCondMin.FlowRateUnit)
 
-        If j = 0 Then
+        If j = -1 Then
             MaxFlowList(1) = Format(cMeter.MeterMaximumFlow, cDefaults.VolumeDisplayDigitsFormat.ToString) & " " & cMeter.MeterMaximumFlowUnit
         Else
             MaxFlowList(1) = Format(cMeter.MeterMaximumFlow, cDefaults.MassDisplayDigitsFormat.ToString) & " " & cMeter.MeterMaximumFlowUnit

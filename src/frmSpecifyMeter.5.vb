@@ -141,7 +141,7 @@ Partial Public Class frmSpecifyMeter
 			'grab other fluid information records
 			
 			If cApplication.ApplicationFluidType = "Other Gas" Then
-				SetupOtherGasProperties(OleDbConNewAppUpdate, OleDbDaOtherLiquids, cApplication.ApplicationFluid)
+				SetupOtherGasProperties(OleDbConNewAppUpdate, OleDbDaOtherGas, cApplication.ApplicationFluid)
 			ElseIf cApplication.ApplicationFluidType = "Other Liquid" Then 
 				SetupOtherLiquidProperties(OleDbConNewAppUpdate, OleDbDaOtherLiquids, cApplication.ApplicationFluid)
 			End If
@@ -181,6 +181,7 @@ Partial Public Class frmSpecifyMeter
 					lCustomerIndex = cCustomer.GetCustomerIndex(OleDbConNewApps, OleDbDaNewApps, frmDataBaseOpen.DataGrid1.CurrentRowIndex)
 					cCustomer.ReadCustomerInformation(OleDbConNewApps, OleDbDaNewApps, lCustomerIndex)
 				End If
+				frmDataBaseOpen.Dispose()
 			End If
 		End If
 		

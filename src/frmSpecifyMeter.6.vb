@@ -774,6 +774,7 @@ Partial Class frmSpecifyMeter
         Dim fmChangeUnits As New frmChangeUnits
 
         fmChangeUnits.ShowDialog()
+        fmChangeUnits.Dispose()
 
     End Sub
 

@@ -54,7 +54,7 @@ Module modCalcIdealGas
     End Sub
 
     ''' <summary>
-    ''' Overwrites the caller's adapter command text and leaves the connection closed on success.
+    ''' Overwrites the caller's adapter command text and leaves the connection closed.
     ''' </summary>
     Public Sub SetupOtherGasProperties(ByRef oledbcnConnection As OleDb.OleDbConnection, _
             ByRef oledbdaAdapter As OleDb.OleDbDataAdapter, _
@@ -88,21 +88,23 @@ Module modCalcIdealGas
         dvView.Table = dsDataSet.Tables(0)
         dvView.Sort = "name ASC"
         ' Find returns -1 if sName is not in othergas, and Item(-1) then throws. In that case the
-        ' module values keep the previous gas and the connection is left open.
+        ' module values keep the previous gas, and the connection is closed all the same.
         Dim iIndex As Integer = dvView.Find(sName)
 
-        'Extract the gas value and send to module.
-        '-----------------------------------------
-        dblOtherGasViscosity = CDbl(dvView.Item(iIndex).Item("viscosity"))
-        sOtherGasViscosityUnit = "cP"
-        dblOtherGasCompressibility = CDbl(dvView.Item(iIndex).Item("z"))
-        dblOtherGasSpecificGravity = CDbl(dvView.Item(iIndex).Item("gs"))
-
-        'Destroy elements.
-        '-----------------
-        dsDataSet.Dispose()
-        dvView.Dispose()
-        oledbcnConnection.Close()
+        Try
+            'Extract the gas value and send to module.
+            '-----------------------------------------
+            dblOtherGasViscosity = CDbl(dvView.Item(iIndex).Item("viscosity"))
+            sOtherGasViscosityUnit = "cP"
+            dblOtherGasCompressibility = CDbl(dvView.Item(iIndex).Item("z"))
+            dblOtherGasSpecificGravity = CDbl(dvView.Item(iIndex).Item("gs"))
+        Finally
+            'Destroy elements.
+            '-----------------
+            dsDataSet.Dispose()
+            dvView.Dispose()
+            oledbcnConnection.Close()
+        End Try
 
     End Sub
 

@@ -100,18 +100,21 @@ Module modCalcLiquifiedGas
 
         Dim RowIndex As Integer
         ' Find matches on the sort column, so Sort must be set first. A missing name gives -1, and
-        ' the indexing below then throws, leaving the previous fluid's values in place.
+        ' the indexing below then throws, leaving the previous fluid's values in place; the
+        ' connection is closed all the same.
         RowIndex = dv.Find(sName)
 
-        dblLiquifiedGasDensityValue = dv(RowIndex).Item("density")
-        sLiquifiedGasDensityUnit = dv(RowIndex).Item("densityunit")
+        Try
+            dblLiquifiedGasDensityValue = dv(RowIndex).Item("density")
+            sLiquifiedGasDensityUnit = dv(RowIndex).Item("densityunit")
 
-        dblLiquifiedGasViscosityValue = dv(RowIndex).Item("viscosity")
-        sLiquifiedGasViscosityUnit = dv(RowIndex).Item("viscosityunit")
-
-        ds.Dispose()
-        dv.Dispose()
-        oledbcnConnection.Close()
+            dblLiquifiedGasViscosityValue = dv(RowIndex).Item("viscosity")
+            sLiquifiedGasViscosityUnit = dv(RowIndex).Item("viscosityunit")
+        Finally
+            ds.Dispose()
+            dv.Dispose()
+            oledbcnConnection.Close()
+        End Try
     End Sub
 
     ''' <summary>

@@ -30,7 +30,7 @@ Module modCalcOtherLiquid
 
     ''' <summary>
     ''' Reads the liquid sName from the otherliquid table. Overwrites the caller's adapter command
-    ''' text and leaves the connection closed on success.
+    ''' text and leaves the connection closed.
     ''' </summary>
     Public Sub SetupOtherLiquidProperties(ByRef oledbcnConnection As OleDb.OleDbConnection, _
             ByRef oledbdaAdapter As OleDb.OleDbDataAdapter, _
@@ -60,18 +60,20 @@ Module modCalcOtherLiquid
         dvView.Sort = "name ASC"
         Dim iIndex As Integer = dvView.Find(sName)
 
-        'Extract the liquid values and send to module.
-        '---------------------------------------------
-        dblOtherLiquidDensity = CDbl(dvView.Item(iIndex).Item("density"))
-        sOtherLiquidDensityUnit = CStr(dvView.Item(iIndex).Item("densityunit"))
-        dblOtherLiquidViscosity = CDbl(dvView.Item(iIndex).Item("viscosity"))
-        sOtherLiquidViscosityUnit = CStr(dvView.Item(iIndex).Item("viscosityunit"))
-
-        'Destroy elements.
-        '-----------------
-        dsDataSet.Dispose()
-        dvView.Dispose()
-        oledbcnConnection.Close()
+        Try
+            'Extract the liquid values and send to module.
+            '---------------------------------------------
+            dblOtherLiquidDensity = CDbl(dvView.Item(iIndex).Item("density"))
+            sOtherLiquidDensityUnit = CStr(dvView.Item(iIndex).Item("densityunit"))
+            dblOtherLiquidViscosity = CDbl(dvView.Item(iIndex).Item("viscosity"))
+            sOtherLiquidViscosityUnit = CStr(dvView.Item(iIndex).Item("viscosityunit"))
+        Finally
+            'Destroy elements.
+            '-----------------
+            dsDataSet.Dispose()
+            dvView.Dispose()
+            oledbcnConnection.Close()
+        End Try
 
     End Sub
 

@@ -9,8 +9,8 @@ Module modMain
     End Sub
 
     ''' <summary>
-    ''' Any exception here, including a start without a .vta argument, is swallowed, so the form
-    ''' opens without a loaded file and Timer1 stays off.
+    ''' On any exception here the form opens without a loaded file and Timer1 stays off. It is shown
+    ''' when a .vta file was named; a start without one is not told.
     ''' </summary>
     Public Sub CheckStartup(ByRef myform As frmApplication)
 
@@ -43,7 +43,10 @@ Module modMain
 
 
             myform.Timer1.Enabled = True
-        Catch
+        Catch ex As Exception
+            If InStr(Environment.CommandLine, ".vta", CompareMethod.Text) > 0 Then
+                MsgBox("The file could not be opened." & Chr(13) & ex.Message, MsgBoxStyle.Critical, "Open Error")
+            End If
         End Try
 
 

@@ -74,6 +74,16 @@ Public Class MainWindowTests
         Raise(cboBox, "OnSelectionChangeCommitted", EventArgs.Empty)
     End Sub
 
+    ''' <summary>
+    ''' Text typed in a combo box's own box while its list is open: Windows raises
+    ''' SelectedIndexChanged with the typed text as the list follows it; Mono does not, so it is
+    ''' raised here.
+    ''' </summary>
+    Private Shared Sub TypeIn(ByVal cboBox As ComboBox, ByVal sText As String)
+        cboBox.Text = sText
+        Raise(cboBox, "OnSelectedIndexChanged", EventArgs.Empty)
+    End Sub
+
     Private Shared Sub ClickToolBar(ByVal tbToolBar As ToolBar, ByVal iButton As Integer)
         Raise(tbToolBar, "OnButtonClick", New ToolBarButtonClickEventArgs(tbToolBar.Buttons(iButton)))
     End Sub
@@ -222,6 +232,14 @@ Public Class MainWindowTests
             Assert.Equal("Insertion 4 Yes 1,216.90 lb/hr 55,835.78 lb/hr", Join(.Cells(0).Value, .Cells(1).Value, _
                 .Cells(2).Value, .Cells(3).Value, .Cells(4).Value))
         End With
+
+        ' Stored, calculated with another gravity, then loaded back with the stored gas.
+        Answer(Sub() frmMain.btnDatabaseStore.PerformClick(), Reply("No"))
+        frmMain.txtProperty3.Text = "2"
+        Answer(Sub() frmMain.btnCalculate.PerformClick())
+        Answer(Sub() ClickToolBar(frmMain.ToolBar1, 5), OpenRow("ApplicationIndex", cApplication.ApplicationIndex))
+        Assert.Equal("Test air 0.0181 1 1 0.585", Join(frmMain.cboFluid.Text, frmMain.txtProperty1.Text, _
+            frmMain.txtProperty2.Text, frmMain.txtProperty3.Text, Format(Val(frmMain.txtDensityMax.Text), "0.000")))
     End Sub
 
     <Fact>
@@ -280,6 +298,10 @@ Public Class MainWindowTests
             Assert.Contains("-DCL-1AHL-", Code(f))
             Pick(f.cboM22InputPower, 0)
             Assert.Contains("-DC-1AH-", Code(f))
+            ' In V service the H/L text, typed, takes DC loop power too.
+            TypeIn(f.cboM22OutputSignal, "One analog output (4-20 mA), one pulse, H/L")
+            Assert.Contains("-DCL-1AHL-", Code(f))
+            Pick(f.cboM22InputPower, 0)
             ' VTP: the transducer rises to the range of 414.7 psi-A; a higher one stays.
             Pick(f.cboM22ProcessFluid, 2)
             Assert.EndsWith("-P4", Code(f))
@@ -300,6 +322,8 @@ Public Class MainWindowTests
             Assert.Contains("-80S-300-", Code(f))
             ' The M23: a compact probe takes the compression connections only.
             Answer(Sub() f.cboM22ParentModelNumber.SelectedIndex = 1, Reply("Yes"))
+            TypeIn(f.cboM23OutputSignal, "One analog output (4-20 mA), one pulse, H/L")
+            Assert.Contains("-DCL-1AHL-", Code(f))
             Assert.Equal(21, f.cboM23ProcessConnection.Items.Count)
             Pick(f.cboM23ProbeLength, 1)
             Assert.Equal("7 -CL- CNPT", Join(f.cboM23ProcessConnection.Items.Count, Code(f).Substring(5, 4), f.txtM23ProcessConnection.Text))
