@@ -465,7 +465,7 @@ Partial Public Class frmSpecifyMeter
     ''' </summary>
     Public Sub CopySelectedMeterData(ByRef cSelectedMeter As clsSizedMeters)
 
-        If cSelectedMeter.MeterType.ToString = "MODEL_M22" Then
+        If cSelectedMeter.MeterType = "MODEL_M22" Then
             cCurrentlySpecifiedMeter.ParentNumber = "M22"
             cCurrentlySpecifiedMeter.MeterSizeName = cSelectedMeter.cMeterM22.MeterSizeName
             cCurrentlySpecifiedMeter.InsideDiameter = cSelectedMeter.cMeterM22.MeterInsideDiameter
@@ -541,9 +541,9 @@ Partial Public Class frmSpecifyMeter
 
         If j = -1 Then
 
-            MinFlowList(1) = Format(cMeter.MeterMinimumFlow, cDefaults.VolumeDisplayDigitsFormat.ToString) & " " & cMeter.MeterMinimumFlowUnit
+            MinFlowList(1) = Format(cMeter.MeterMinimumFlow, cDefaults.VolumeDisplayDigitsFormat) & " " & cMeter.MeterMinimumFlowUnit
         Else
-            MinFlowList(1) = Format(cMeter.MeterMinimumFlow, cDefaults.MassDisplayDigitsFormat.ToString) & " " & cMeter.MeterMinimumFlowUnit
+            MinFlowList(1) = Format(cMeter.MeterMinimumFlow, cDefaults.MassDisplayDigitsFormat) & " " & cMeter.MeterMinimumFlowUnit
         End If
 
         dv.Table = dsgDataSetUnits.Tables("mass")
@@ -551,16 +551,16 @@ Partial Public Class frmSpecifyMeter
         j = dv.Find(cApplication.cProcessCondMin.FlowRateUnit)
 
         If j = -1 Then
-            MaxFlowList(1) = Format(cMeter.MeterMaximumFlow, cDefaults.VolumeDisplayDigitsFormat.ToString) & " " & cMeter.MeterMaximumFlowUnit
+            MaxFlowList(1) = Format(cMeter.MeterMaximumFlow, cDefaults.VolumeDisplayDigitsFormat) & " " & cMeter.MeterMaximumFlowUnit
         Else
-            MaxFlowList(1) = Format(cMeter.MeterMaximumFlow, cDefaults.MassDisplayDigitsFormat.ToString) & " " & cMeter.MeterMaximumFlowUnit
+            MaxFlowList(1) = Format(cMeter.MeterMaximumFlow, cDefaults.MassDisplayDigitsFormat) & " " & cMeter.MeterMaximumFlowUnit
         End If
-        DeltaPressureList(1) = Format(cMeter.PressureDrop, cDefaults.PressureDisplayDigitsFormat.ToString) & " " & cMeter.PressureDropUnits
-        MinReyList(1) = Format(cMeter.MinimumReynolds, cDefaults.UnitlessDisplayDigitsFormat.ToString)
-        MaxReyList(1) = Format(cMeter.MaximumReynolds, cDefaults.UnitlessDisplayDigitsFormat.ToString)
-        MinVelocityList(1) = Format(cMeter.MinimumVelocity, cDefaults.VelocityDisplayDigitsFormat.ToString) & " " & cMeter.MinimumVelocityUnit
-        NomVelocityList(1) = Format(cMeter.NominalVelocity, cDefaults.VelocityDisplayDigitsFormat.ToString) & " " & cMeter.NominalVelocityUnit
-        MaxVelocityList(1) = Format(cMeter.MaximumVelocity, cDefaults.VelocityDisplayDigitsFormat.ToString) & " " & cMeter.MaximumVelocityUnit
+        DeltaPressureList(1) = Format(cMeter.PressureDrop, cDefaults.PressureDisplayDigitsFormat) & " " & cMeter.PressureDropUnits
+        MinReyList(1) = Format(cMeter.MinimumReynolds, cDefaults.UnitlessDisplayDigitsFormat)
+        MaxReyList(1) = Format(cMeter.MaximumReynolds, cDefaults.UnitlessDisplayDigitsFormat)
+        MinVelocityList(1) = Format(cMeter.MinimumVelocity, cDefaults.VelocityDisplayDigitsFormat) & " " & cMeter.MinimumVelocityUnit
+        NomVelocityList(1) = Format(cMeter.NominalVelocity, cDefaults.VelocityDisplayDigitsFormat) & " " & cMeter.NominalVelocityUnit
+        MaxVelocityList(1) = Format(cMeter.MaximumVelocity, cDefaults.VelocityDisplayDigitsFormat) & " " & cMeter.MaximumVelocityUnit
 
         ' Set warning data row
         SizeList(2) = "Warnings                                                              "

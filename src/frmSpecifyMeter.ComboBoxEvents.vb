@@ -148,7 +148,7 @@ Partial Public Class frmSpecifyMeter
         dv.Table = dsgDataSetMeters.Tables("Inline")
         dv.Sort = "name ASC"
         ' The Inline table is searched by name. Its inside diameter is taken as inches.
-        Dim foundRow As Integer = dv.Find(cboM22Size.Text.ToString)
+        Dim foundRow As Integer = dv.Find(cboM22Size.Text)
         cmeters.cMeterM22.MeterSizeName = dv(foundRow).Item("name")
         cmeters.cMeterM22.MeterInsideDiameter = CDbl(dv(foundRow).Item("InsideDia"))
         cmeters.cMeterM22.MeterInsideDiameterUnit = "in"
@@ -217,7 +217,7 @@ Partial Public Class frmSpecifyMeter
         dvEM.Dispose()
         ' Order code "L" locks the mounting text box. Any other code lets the user edit that model
         ' code segment by hand.
-        If txtM22ElectronicsMountingM22.Text.ToString = "L" Then
+        If txtM22ElectronicsMountingM22.Text = "L" Then
             txtM22ElectronicsMountingM22.ReadOnly = True
         Else
             txtM22ElectronicsMountingM22.ReadOnly = False
@@ -503,7 +503,7 @@ Partial Public Class frmSpecifyMeter
         Dim foundRow As Integer = dv.Find(cboM23ElectronicsMounting.Text)
         txtM23ElectronicsMounting.Text = dv(foundRow).Item("ordercode")
         dv.Dispose()
-        If txtM23ElectronicsMounting.Text.ToString = "L" Then
+        If txtM23ElectronicsMounting.Text = "L" Then
             txtM23ElectronicsMounting.ReadOnly = True
         Else
             txtM23ElectronicsMounting.ReadOnly = False

@@ -6,7 +6,7 @@ Partial Public Class frmSpecifyMeter
 	
 	Private Sub frmSpecifyMeter_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
 		
-		StatusBar1.Panels(0).Text = CStr(iMeterIndex) & " of " & colSpecifiedMeters.Count
+		StatusBar1.Panels(0).Text = iMeterIndex & " of " & colSpecifiedMeters.Count
 		'populate fields
 		If colSpecifiedMeters.Count < 2 Then
 			btnPrevious.Enabled = False
@@ -36,7 +36,7 @@ Partial Public Class frmSpecifyMeter
 		'Form Icon
 		Icon = New Drawing.Icon(Application.StartupPath & "\Icons\SpecifyMeter.ico")
 		Dim sFileName As String = IO.Path.Combine(Application.StartupPath, "Icons", "MeterSmall.ico")
-		Dim smallIcon As Bitmap = New Bitmap(sFileName.ToString)
+		Dim smallIcon As Bitmap = New Bitmap(sFileName)
 		' Add appends rather than inserting at 20. Afterwards the new icon is the last image, and
 		' images after position 20 move down by one. The list must hold more than 20 images.
 		ImageList1.Images.RemoveAt(20)
@@ -48,7 +48,7 @@ Partial Public Class frmSpecifyMeter
 		
 		Try
 			' Any failure here is swallowed, leaving the meter's stored serial number unchanged.
-			cCurrentlySpecifiedMeter.SerialNumber = txtSerialNumber.Text.ToString
+			cCurrentlySpecifiedMeter.SerialNumber = txtSerialNumber.Text
 			
 			' Toolbar buttons 11-13 and the Cut/Copy/Paste menus are switched off whenever a text
 			' field loses focus.
@@ -159,9 +159,9 @@ Partial Public Class frmSpecifyMeter
 		Dim lCustomerIndex As Integer
 		' An application name is required. An empty InputBox result, including Cancel, stops the
 		' save before any table is written.
-		If cApplication.ApplicationName.ToString = "" Then
+		If cApplication.ApplicationName = "" Then
 			cApplication.ApplicationName = InputBox("Please Enter An Application Name", "Application Name")
-			If cApplication.ApplicationName.ToString = "" Then
+			If cApplication.ApplicationName = "" Then
 				MsgBox("Cannot save application data without an Application Name", _
 					   MsgBoxStyle.Critical, _
 					   "Input Error")
@@ -194,11 +194,11 @@ Partial Public Class frmSpecifyMeter
 		UpdateProcessParametersPressure(OleDbConNewAppUpdate, OleDbDaProcessParams)
 		
 		'update other gas table
-		If cApplication.ApplicationFluidType.ToString = "Other Gas" Then
+		If cApplication.ApplicationFluidType = "Other Gas" Then
 			UpdateOtherGasParameters(OleDbConNewAppUpdate, OleDbDaOtherGas)
-		ElseIf cApplication.ApplicationFluidType.ToString = "Other Liquid" Then 
+		ElseIf cApplication.ApplicationFluidType = "Other Liquid" Then 
 			UpdateOtherLiquidParameters(OleDbConNewAppUpdate, OleDbDaOtherLiquids)
-		ElseIf cApplication.ApplicationFluidType.ToString = "Liquified Gas" Then 
+		ElseIf cApplication.ApplicationFluidType = "Liquified Gas" Then 
 			UpdateLiquifiedGasParameters(OleDbConNewAppUpdate, OleDbDaLiquifiedGas)
 		End If
 		
@@ -253,40 +253,40 @@ Partial Public Class frmSpecifyMeter
 		If cSpecMeter.ParentNumber = "M22" Then
 			txtM22ParentModelNumber.Clear()
 			'Update m22 information
-			txtM22TagNumber.Text = cSpecMeter.TagNumber.ToString
+			txtM22TagNumber.Text = cSpecMeter.TagNumber
 			cbDoNotPrintMeter.Checked = cSpecMeter.PrintInfo
-			cboM22ProcessFluid.Text = GetComboData(dsDataSetM22Features, "ProcessFluid", cSpecMeter.ProcessFluid.ToString)
+			cboM22ProcessFluid.Text = GetComboData(dsDataSetM22Features, "ProcessFluid", cSpecMeter.ProcessFluid)
 			'update meter size
 			Dim iposition As Integer
-			iposition = InStr(cSpecMeter.ProbeLength_MeterSize.ToString, "-", CompareMethod.Text)
+			iposition = InStr(cSpecMeter.ProbeLength_MeterSize, "-", CompareMethod.Text)
 			' ProbeLength_MeterSize packs the M22 size code into characters 1-2 and the material
 			' code into character 3 (Mid is 1-based). For a value "ABC", size is "AB" and material
 			' is "C".
-			cboM22Size.Text = GetComboData(dsDataSetM22Features, "Size", Mid(cSpecMeter.ProbeLength_MeterSize.ToString, 1, 2))
-			cboM22Material.Text = GetComboData(dsDataSetM22Features, "Material", Mid(cSpecMeter.ProbeLength_MeterSize.ToString, 3, 1))
-			cboM22Flange.Text = GetComboData(dsDataSetM22Features, "Flange", cSpecMeter.ProcessConnection_Flange.ToString)
+			cboM22Size.Text = GetComboData(dsDataSetM22Features, "Size", Mid(cSpecMeter.ProbeLength_MeterSize, 1, 2))
+			cboM22Material.Text = GetComboData(dsDataSetM22Features, "Material", Mid(cSpecMeter.ProbeLength_MeterSize, 3, 1))
+			cboM22Flange.Text = GetComboData(dsDataSetM22Features, "Flange", cSpecMeter.ProcessConnection_Flange)
 			
 			' Any mounting value other than "L" or "R()" is custom text. In that case the combo
 			' shows item 1 and the raw value goes into the text box, because the feature table has
 			' no order code to look up.
-			If cSpecMeter.ElectronicsMounting.ToString <> "L" And cSpecMeter.ElectronicsMounting.ToString <> "R()" Then
+			If cSpecMeter.ElectronicsMounting <> "L" And cSpecMeter.ElectronicsMounting <> "R()" Then
 				cboM22ElectronicsMounting.Text = cboM22ElectronicsMounting.Items.Item(1)
-				txtM22ElectronicsMountingM22.Text = cSpecMeter.ElectronicsMounting.ToString
+				txtM22ElectronicsMountingM22.Text = cSpecMeter.ElectronicsMounting
 			Else
-				cboM22ElectronicsMounting.Text = GetComboData(dsDataSetM22Features, "ElectronicsMounting", cSpecMeter.ElectronicsMounting.ToString)
+				cboM22ElectronicsMounting.Text = GetComboData(dsDataSetM22Features, "ElectronicsMounting", cSpecMeter.ElectronicsMounting)
 			End If
-			cboM22DisplayOption.Text = GetComboData(dsDataSetM22Features, "DisplayOption", cSpecMeter.DisplayOptions.ToString)
-			cboM22InputPower.Text = GetComboData(dsDataSetM22Features, "InputPower", cSpecMeter.InputPower.ToString)
-			cboM22OutputSignal.Text = GetComboData(dsDataSetM22Features, "OutputSignal", cSpecMeter.OutputSignal.ToString)
-			cboM22ProcessTemperature.Text = GetComboData(dsDataSetM22Features, "ProcessTemperature", cSpecMeter.ProcessTemperature.ToString)
-			cboM22PressureTransducer.Text = GetComboData(dsDataSetM22Features, "PressureTransducer", cSpecMeter.PressureTransducer.ToString)
+			cboM22DisplayOption.Text = GetComboData(dsDataSetM22Features, "DisplayOption", cSpecMeter.DisplayOptions)
+			cboM22InputPower.Text = GetComboData(dsDataSetM22Features, "InputPower", cSpecMeter.InputPower)
+			cboM22OutputSignal.Text = GetComboData(dsDataSetM22Features, "OutputSignal", cSpecMeter.OutputSignal)
+			cboM22ProcessTemperature.Text = GetComboData(dsDataSetM22Features, "ProcessTemperature", cSpecMeter.ProcessTemperature)
+			cboM22PressureTransducer.Text = GetComboData(dsDataSetM22Features, "PressureTransducer", cSpecMeter.PressureTransducer)
 			'update meter dimensions
 			gbModelM22.Visible = True
 			gbModelM23.Visible = False
 			sizedM22 = New clsSizedMeters("MODEL_M22")
 			sizedM22.cMeterM22.MeterSizeName = cSpecMeter.MeterSizeName
 			sizedM22.cMeterM22.MeterInsideDiameter = cSpecMeter.InsideDiameter
-			sizedM22.cMeterM22.MeterInsideDiameterUnit = cSpecMeter.InsidiameterUnit.ToString
+			sizedM22.cMeterM22.MeterInsideDiameterUnit = cSpecMeter.InsidiameterUnit
 			ResizeMeter(sizedM22)
 			sizedM22 = Nothing
 			' M22 shows parent model item 0 and M23 shows item 1.
@@ -295,31 +295,31 @@ Partial Public Class frmSpecifyMeter
 		Else
 			'update m23 info
 			txtM23ParentModelNumber.Clear()
-			txtM23TagNumber.Text = cSpecMeter.TagNumber.ToString
+			txtM23TagNumber.Text = cSpecMeter.TagNumber
 			cbDoNotPrintMeter.Checked = cSpecMeter.PrintInfo
-			cboM23ProcessFluid.Text = GetComboData(dsDataSetM23Features, "ProcessFluid", cSpecMeter.ProcessFluid.ToString)
-			cboM23ProbeLength.Text = GetComboData(dsDataSetM23Features, "ProbeLength", cSpecMeter.ProbeLength_MeterSize.ToString)
+			cboM23ProcessFluid.Text = GetComboData(dsDataSetM23Features, "ProcessFluid", cSpecMeter.ProcessFluid)
+			cboM23ProbeLength.Text = GetComboData(dsDataSetM23Features, "ProbeLength", cSpecMeter.ProbeLength_MeterSize)
 			' Same custom-mounting rule as the M22 branch: only "L" and "R()" are looked up as
 			' order codes.
-			If cSpecMeter.ElectronicsMounting.ToString <> "L" And cSpecMeter.ElectronicsMounting.ToString <> "R()" Then
+			If cSpecMeter.ElectronicsMounting <> "L" And cSpecMeter.ElectronicsMounting <> "R()" Then
 				cboM23ElectronicsMounting.Text = cboM23ElectronicsMounting.Items.Item(1)
-				txtM23ElectronicsMounting.Text = cSpecMeter.ElectronicsMounting.ToString
+				txtM23ElectronicsMounting.Text = cSpecMeter.ElectronicsMounting
 			Else
-				cboM23ElectronicsMounting.Text = GetComboData(dsDataSetM23Features, "ElectronicsMounting", cSpecMeter.ElectronicsMounting.ToString)
+				cboM23ElectronicsMounting.Text = GetComboData(dsDataSetM23Features, "ElectronicsMounting", cSpecMeter.ElectronicsMounting)
 			End If
-			cboM23DisplayOption.Text = GetComboData(dsDataSetM23Features, "DisplayOption", cSpecMeter.DisplayOptions.ToString)
-			cboM23InputPower.Text = GetComboData(dsDataSetM23Features, "InputPower", cSpecMeter.InputPower.ToString)
-			cboM23OutputSignal.Text = GetComboData(dsDataSetM23Features, "OutputSignal", cSpecMeter.OutputSignal.ToString)
-			cboM23ProcessTemperature.Text = GetComboData(dsDataSetM23Features, "ProcessTemperature", cSpecMeter.ProcessTemperature.ToString)
-			cboM23PressureTransducer.Text = GetComboData(dsDataSetM23Features, "PressureTransducer", cSpecMeter.PressureTransducer.ToString)
-			cboM23ProcessConnection.Text = GetComboData(dsDataSetM23Features, "ProcessConnection", cSpecMeter.ProcessConnection_Flange.ToString)
+			cboM23DisplayOption.Text = GetComboData(dsDataSetM23Features, "DisplayOption", cSpecMeter.DisplayOptions)
+			cboM23InputPower.Text = GetComboData(dsDataSetM23Features, "InputPower", cSpecMeter.InputPower)
+			cboM23OutputSignal.Text = GetComboData(dsDataSetM23Features, "OutputSignal", cSpecMeter.OutputSignal)
+			cboM23ProcessTemperature.Text = GetComboData(dsDataSetM23Features, "ProcessTemperature", cSpecMeter.ProcessTemperature)
+			cboM23PressureTransducer.Text = GetComboData(dsDataSetM23Features, "PressureTransducer", cSpecMeter.PressureTransducer)
+			cboM23ProcessConnection.Text = GetComboData(dsDataSetM23Features, "ProcessConnection", cSpecMeter.ProcessConnection_Flange)
 			
 			gbModelM22.Visible = False
 			gbModelM23.Visible = True
 			sizedM23 = New clsSizedMeters("MODEL_M23")
 			sizedM23.cMeterM23.MeterSizeName = cSpecMeter.MeterSizeName
 			sizedM23.cMeterM23.MeterInsideDiameter = cSpecMeter.InsideDiameter
-			sizedM23.cMeterM23.MeterInsideDiameterUnit = cSpecMeter.InsidiameterUnit.ToString
+			sizedM23.cMeterM23.MeterInsideDiameterUnit = cSpecMeter.InsidiameterUnit
 			ResizeMeter(sizedM23)
 			sizedM23 = Nothing
 			cboM23ParentModelNumber.Text = cboM23ParentModelNumber.Items.Item(1)
@@ -333,9 +333,9 @@ Partial Public Class frmSpecifyMeter
 		' From here dsSelectedAccessories refers to the available set. The selected grid stays
 		' bound to the table assigned above.
 		Rowcount = dsSelectedAccessories.Tables(0).Rows.Count
-		txtSpecifiedMeterWarnings.Text = cSpecMeter.SpecifiedMeterWarnings.ToString
-		txtSerialNumber.Text = cSpecMeter.SerialNumber.ToString
-		txtSpecialNotes.Text = cSpecMeter.SpecialNotes.ToString
+		txtSpecifiedMeterWarnings.Text = cSpecMeter.SpecifiedMeterWarnings
+		txtSerialNumber.Text = cSpecMeter.SerialNumber
+		txtSpecialNotes.Text = cSpecMeter.SpecialNotes
 		
 		UpdateModelCode()
 	End Sub

@@ -194,7 +194,7 @@ Partial Public Class frmSpecifyMeter
         Else
             FlangeIndex = 0
         End If
-        FlangeString = cCurrentlySpecifiedMeter.ProcessConnection_Flange.ToString
+        FlangeString = cCurrentlySpecifiedMeter.ProcessConnection_Flange
         Select Case FlangeString
             ' Class "0" always takes item 0, whatever the size. A value not listed leaves the
             ' flange selection unchanged.

@@ -411,7 +411,7 @@ Partial Class frmSpecifyMeter
         '-------------------------
         If SaveFileDialog1.ShowDialog = DialogResult.OK Then
             ' Nothing is stored if the dialog is cancelled.
-            StoreApplicationData(SaveFileDialog1.FileName.ToString)
+            StoreApplicationData(SaveFileDialog1.FileName)
         End If
 
     End Sub
@@ -466,7 +466,7 @@ Partial Class frmSpecifyMeter
 
         'Check that the Electronics mounting is correct.
         '-----------------------------------------------
-        If (Not txtM23ElectronicsMounting.Text.ToString = "L") Then
+        If (Not txtM23ElectronicsMounting.Text = "L") Then
             txtM23ElectronicsMounting.Clear()
             MsgBox("Enter the remote cable length in feet.", MsgBoxStyle.Information, "Remote Cable Length")
             txtM23ElectronicsMounting.Clear()
@@ -498,14 +498,14 @@ Partial Class frmSpecifyMeter
 
             'Get the cable distance entry.
             '-----------------------------
-            dblMountDistance = CDbl(txtM23ElectronicsMounting.Text.ToString)
+            dblMountDistance = CDbl(txtM23ElectronicsMounting.Text)
 
             'Test for the 50 foot maximum.
             '-----------------------------
             If (dblMountDistance > 50.0) Then
                 ' The capped text is parsed again below, so this format must yield text that CInt
                 ' can read.
-                txtM23ElectronicsMounting.Text = Format(50.0, cDefaults.LengthDisplayDigitsFormat.ToString)
+                txtM23ElectronicsMounting.Text = Format(50.0, cDefaults.LengthDisplayDigitsFormat)
                 MsgBox("The remote cable length cannot be above 50.0 feet." & Chr(13) & _
                 "The value has been placed at the maximum of 50.0 feet.", _
                 MsgBoxStyle.Critical, "Cable Length Error")
@@ -513,11 +513,11 @@ Partial Class frmSpecifyMeter
 
             'Store the remote cable length to the class.
             '-------------------------------------------
-            sCharString = CStr(txtM23ElectronicsMounting.Text.ToString)
+            sCharString = txtM23ElectronicsMounting.Text
             ' CInt rounds halves to even, so "12.7" becomes "R(13)" and "12.5" becomes "R(12)".
             ' Format with "##" gives an empty string for 0, so a zero length ends up as "R()".
-            txtM23ElectronicsMounting.Text = "R(" & Format(CInt(sCharString.ToString), "##") & ")"
-            cCurrentlySpecifiedMeter.ElectronicsMounting = txtM23ElectronicsMounting.Text.ToString
+            txtM23ElectronicsMounting.Text = "R(" & Format(CInt(sCharString), "##") & ")"
+            cCurrentlySpecifiedMeter.ElectronicsMounting = txtM23ElectronicsMounting.Text
             bApplicationChangesMade = True
             txtM23DisplayOption.Focus()
 
@@ -526,8 +526,8 @@ Partial Class frmSpecifyMeter
             'If the value is not a number check for "R" or "L" in the
             'first character of the string.
             '--------------------------------------------------------
-            If Not (Strings.Left(txtM23ElectronicsMounting.Text.ToString, 1) = "R" Or _
-                Strings.Left(txtM23ElectronicsMounting.Text.ToString, 1) = "L") Then
+            If Not (Strings.Left(txtM23ElectronicsMounting.Text, 1) = "R" Or _
+                Strings.Left(txtM23ElectronicsMounting.Text, 1) = "L") Then
 
                 ' Only text not starting with R or L gets this message. Text like "R(20)", which
                 ' CDbl cannot parse, skips it and is kept without being written to the meter. Any
@@ -571,7 +571,7 @@ Partial Class frmSpecifyMeter
 
         'Check that the Electronics mounting is correct.
         '-----------------------------------------------
-        If (Not txtM22ElectronicsMountingM22.Text.ToString = "L") Then
+        If (Not txtM22ElectronicsMountingM22.Text = "L") Then
             txtM22ElectronicsMountingM22.Clear()
             MsgBox("Enter the remote cable length in feet.", MsgBoxStyle.Information, "Remote Cable Length")
             txtM22ElectronicsMountingM22.Clear()
@@ -601,12 +601,12 @@ Partial Class frmSpecifyMeter
 
             'Get the cable distance entry.
             '-----------------------------
-            dblMountDistance = CDbl(txtM22ElectronicsMountingM22.Text.ToString)
+            dblMountDistance = CDbl(txtM22ElectronicsMountingM22.Text)
 
             'Test for the 50 foot maximum.
             '-----------------------------
             If (dblMountDistance > 50.0) Then
-                txtM22ElectronicsMountingM22.Text = Format(50.0, cDefaults.LengthDisplayDigitsFormat.ToString)
+                txtM22ElectronicsMountingM22.Text = Format(50.0, cDefaults.LengthDisplayDigitsFormat)
                 MsgBox("The remote cable length cannot be above 50.0 feet." & Chr(13) & _
                 "The value has been placed at the maximum of 50.0 feet.", _
                 MsgBoxStyle.Critical, "Cable Length Error")
@@ -614,9 +614,9 @@ Partial Class frmSpecifyMeter
 
             'Store the remote cable length to the class.
             '-------------------------------------------
-            sCharString = CStr(txtM22ElectronicsMountingM22.Text.ToString)
-            txtM22ElectronicsMountingM22.Text = "R(" & Format(CInt(sCharString.ToString), "##") & ")"
-            cCurrentlySpecifiedMeter.ElectronicsMounting = txtM22ElectronicsMountingM22.Text.ToString
+            sCharString = txtM22ElectronicsMountingM22.Text
+            txtM22ElectronicsMountingM22.Text = "R(" & Format(CInt(sCharString), "##") & ")"
+            cCurrentlySpecifiedMeter.ElectronicsMounting = txtM22ElectronicsMountingM22.Text
             bApplicationChangesMade = True
             txtM22DisplayOption.Focus()
 
@@ -625,8 +625,8 @@ Partial Class frmSpecifyMeter
             'If the value is not a number check for "R" or "L" in the
             'first character of the string.
             '--------------------------------------------------------
-            If Not (Strings.Left(txtM22ElectronicsMountingM22.Text.ToString, 1) = "R" Or _
-                Strings.Left(txtM22ElectronicsMountingM22.Text.ToString, 1) = "L") Then
+            If Not (Strings.Left(txtM22ElectronicsMountingM22.Text, 1) = "R" Or _
+                Strings.Left(txtM22ElectronicsMountingM22.Text, 1) = "L") Then
 
                 MsgBox("Value entered was not in the correct format." & Chr(13) & _
                 "Check the format.", MsgBoxStyle.Critical, "Cable Length Value Error")
@@ -707,7 +707,7 @@ Partial Class frmSpecifyMeter
 
         'Check specified meter selection and compare to the size.
         '--------------------------------------------------------
-        iIndex = InStr(cboM23ProcessConnection.Text.ToString, "Flange")
+        iIndex = InStr(cboM23ProcessConnection.Text, "Flange")
         If (iIndex > 0) Then
 
             'Send the flange or connection to the class.
@@ -716,7 +716,7 @@ Partial Class frmSpecifyMeter
 
             ' Each label must match the item text exactly, case included. Text with no matching
             ' label leaves ProcessConnection_Flange as it was.
-            Select Case cboM23ProcessConnection.Text.ToString
+            Select Case cboM23ProcessConnection.Text
 
                 Case "Compression, 2 inch 150# Flange"
                     cCurrentlySpecifiedMeter.ProcessConnection_Flange = "C150"
@@ -761,7 +761,7 @@ Partial Class frmSpecifyMeter
 
             ' Find returns -1 when the code is not in M23_featurelist, and Item(-1) then throws.
             ' The flange code must exist there as an ordercode.
-            iIndex = dvDataView.Find(cCurrentlySpecifiedMeter.ProcessConnection_Flange.ToString)
+            iIndex = dvDataView.Find(cCurrentlySpecifiedMeter.ProcessConnection_Flange)
             ' The combo text is replaced by the table description for the stored code.
             cboM23ProcessConnection.Text = CStr(dvDataView.Item(iIndex).Item("description"))
 

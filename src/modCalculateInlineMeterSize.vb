@@ -26,8 +26,8 @@ Module modCalculateInlineMeterSize
         'Calculate the upper and lower variances.
         '----------------------------------------
         sQuery = "SELECT inline.* FROM inline WHERE "
-        sQuery = sQuery & "(insidedia > " & CStr((0.5 * dblPipeID).ToString("00000.0###", nfiNumberFormat)) & ") AND "
-        sQuery = sQuery & "(insidedia < " & CStr((1.75 * dblPipeID).ToString("00000.0###", nfiNumberFormat)) & ")"
+        sQuery = sQuery & "(insidedia > " & (0.5 * dblPipeID).ToString("00000.0###", nfiNumberFormat) & ") AND "
+        sQuery = sQuery & "(insidedia < " & (1.75 * dblPipeID).ToString("00000.0###", nfiNumberFormat) & ")"
 
         'Query the database and create a custom dataview for data extraction.
         '--------------------------------------------------------------------

@@ -20,7 +20,7 @@ Module modMain
             Dim cmd As String
             Dim strl As Integer
             Dim strl2 As Integer
-            cmd = Environment.CommandLine.ToString()
+            cmd = Environment.CommandLine
 
             strl = Len(cmd)
             strl2 = InStr(cmd, ".exe", CompareMethod.Text)
@@ -33,7 +33,7 @@ Module modMain
             ' skipping the separator before the path.
             cmd = Mid(cmd, 2, strl2 + 2)
             cmd = Trim(cmd)
-            LoadApplicationData(cmd.ToString)
+            LoadApplicationData(cmd)
             myform.UpdateFormWithApp()
             myform.UpdateCalculatedData()
             ' Set after the form updates, so the freshly loaded file counts as unchanged.
@@ -59,10 +59,10 @@ Module modMain
         If CustomerAction = 0 Then
             frmCustomerDetails = New frmCustomer("0") 'blank, but we are adding a new customer - 0
         Else
-            If cCustomer.CustomerIndex.ToString = "" Or CustomerAction = -1 Then
+            If cCustomer.CustomerIndex = "" Or CustomerAction = -1 Then
                 frmCustomerDetails = New frmCustomer("") 'nobody pick first record
             Else
-                frmCustomerDetails = New frmCustomer(cCustomer.CustomerIndex.ToString)
+                frmCustomerDetails = New frmCustomer(cCustomer.CustomerIndex)
             End If
         End If
         If CustomerAction = 0 Then 'add
