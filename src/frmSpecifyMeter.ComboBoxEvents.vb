@@ -191,7 +191,6 @@ Partial Public Class frmSpecifyMeter
             dv.Sort = "description ASC"
             foundRow = dv.Find(cboM22Size.Text)
             txtM22MeterSize.Text = dv(foundRow).Item("ordercode")
-            txtM22MeterSize.Text = txtM22MeterSize.Text
         Catch
             dv.Dispose()
             Exit Sub

@@ -35,8 +35,7 @@ Partial Public Class frmSpecifyMeter
 		
 		'Form Icon
 		Icon = New Drawing.Icon(Application.StartupPath & "\Icons\SpecifyMeter.ico")
-		Dim sFileName As String = IO.Path.Combine(Application.StartupPath, "Icons", "MeterSmall.ico")
-		Dim smallIcon As Bitmap = New Bitmap(sFileName)
+		Dim smallIcon As Bitmap = New Bitmap(IO.Path.Combine(Application.StartupPath, "Icons", "MeterSmall.ico"))
 		' Add appends rather than inserting at 20. Afterwards the new icon is the last image, and
 		' images after position 20 move down by one. The list must hold more than 20 images.
 		ImageList1.Images.RemoveAt(20)
@@ -246,7 +245,6 @@ Partial Public Class frmSpecifyMeter
 	End Sub
 	Private Sub UpdateForm(ByRef cSpecMeter As clsSpecifiedMeter)
 		'Updates the form with the specified Meter data
-		Dim Rowcount As Integer
 		
 		Dim sizedM22 As clsSizedMeters
 		Dim sizedM23 As clsSizedMeters
@@ -257,8 +255,6 @@ Partial Public Class frmSpecifyMeter
 			cbDoNotPrintMeter.Checked = cSpecMeter.PrintInfo
 			cboM22ProcessFluid.Text = GetComboData(dsDataSetM22Features, "ProcessFluid", cSpecMeter.ProcessFluid)
 			'update meter size
-			Dim iposition As Integer
-			iposition = InStr(cSpecMeter.ProbeLength_MeterSize, "-", CompareMethod.Text)
 			' ProbeLength_MeterSize packs the M22 size code into characters 1-2 and the material
 			' code into character 3 (Mid is 1-based). For a value "ABC", size is "AB" and material
 			' is "C".
@@ -332,7 +328,6 @@ Partial Public Class frmSpecifyMeter
 		dsSelectedAccessories = cSpecMeter.AvailableAccessories
 		' From here dsSelectedAccessories refers to the available set. The selected grid stays
 		' bound to the table assigned above.
-		Rowcount = dsSelectedAccessories.Tables(0).Rows.Count
 		txtSpecifiedMeterWarnings.Text = cSpecMeter.SpecifiedMeterWarnings
 		txtSerialNumber.Text = cSpecMeter.SerialNumber
 		txtSpecialNotes.Text = cSpecMeter.SpecialNotes

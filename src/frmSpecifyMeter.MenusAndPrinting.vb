@@ -482,7 +482,6 @@ Partial Class frmSpecifyMeter
     Private Sub txtM23ElectronicsMounting_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtM23ElectronicsMounting.LostFocus
 
         Dim dblMountDistance As Double
-        Dim sCharString As String
 
         'Check for a NULL string.
         '------------------------
@@ -513,10 +512,9 @@ Partial Class frmSpecifyMeter
 
             'Store the remote cable length to the class.
             '-------------------------------------------
-            sCharString = txtM23ElectronicsMounting.Text
             ' CInt rounds halves to even, so "12.7" becomes "R(13)" and "12.5" becomes "R(12)".
             ' Format with "##" gives an empty string for 0, so a zero length ends up as "R()".
-            txtM23ElectronicsMounting.Text = "R(" & Format(CInt(sCharString), "##") & ")"
+            txtM23ElectronicsMounting.Text = "R(" & Format(CInt(txtM23ElectronicsMounting.Text), "##") & ")"
             cCurrentlySpecifiedMeter.ElectronicsMounting = txtM23ElectronicsMounting.Text
             bApplicationChangesMade = True
             txtM23DisplayOption.Focus()
@@ -586,7 +584,6 @@ Partial Class frmSpecifyMeter
     Private Sub txtM22ElectronicsMountingM22_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtM22ElectronicsMountingM22.LostFocus
 
         Dim dblMountDistance As Double
-        Dim sCharString As String
 
         'Check for a NULL string.
         '------------------------
@@ -614,8 +611,7 @@ Partial Class frmSpecifyMeter
 
             'Store the remote cable length to the class.
             '-------------------------------------------
-            sCharString = txtM22ElectronicsMountingM22.Text
-            txtM22ElectronicsMountingM22.Text = "R(" & Format(CInt(sCharString), "##") & ")"
+            txtM22ElectronicsMountingM22.Text = "R(" & Format(CInt(txtM22ElectronicsMountingM22.Text), "##") & ")"
             cCurrentlySpecifiedMeter.ElectronicsMounting = txtM22ElectronicsMountingM22.Text
             bApplicationChangesMade = True
             txtM22DisplayOption.Focus()
@@ -667,7 +663,6 @@ Partial Class frmSpecifyMeter
     Private Sub cboM22Flange_SelectionChangeCommitted(ByVal sender As Object, ByVal e As System.EventArgs) Handles cboM22Flange.SelectionChangeCommitted
 
         Dim iIndex As Integer
-        Dim cConnection As String
 
         'Check specified meter selection and compare to the size.
         '--------------------------------------------------------
@@ -677,8 +672,6 @@ Partial Class frmSpecifyMeter
         'Send the flange or connection to the class.
         '-------------------------------------------
         If (iIndex > 0) Then
-            ' TestProcessConnection always receives an empty connection string here.
-            cConnection = ""
             Select Case iIndex
                 Case 1
                     cCurrentlySpecifiedMeter.ProcessConnection_Flange = "150"
@@ -693,7 +686,7 @@ Partial Class frmSpecifyMeter
                 Case 6
                     cCurrentlySpecifiedMeter.ProcessConnection_Flange = "64"
             End Select
-            Call TestProcessConnection(cCurrentlySpecifiedMeter, cConnection)
+            Call TestProcessConnection(cCurrentlySpecifiedMeter, "")
             Call SetupMeterFlange()
         End If
 
@@ -702,7 +695,6 @@ Partial Class frmSpecifyMeter
     Private Sub cboM23ProcessConnection_SelectionChangeCommitted(ByVal sender As Object, ByVal e As System.EventArgs) Handles cboM23ProcessConnection.SelectionChangeCommitted
 
         Dim iIndex As Integer
-        Dim cMeterConfiguration As String
         Dim dvDataView As DataView
 
         'Check specified meter selection and compare to the size.
@@ -712,8 +704,6 @@ Partial Class frmSpecifyMeter
 
             'Send the flange or connection to the class.
             '-------------------------------------------
-            cMeterConfiguration = ""
-
             ' Each label must match the item text exactly, case included. Text with no matching
             ' label leaves ProcessConnection_Flange as it was.
             Select Case cboM23ProcessConnection.Text
@@ -752,7 +742,7 @@ Partial Class frmSpecifyMeter
                     cCurrentlySpecifiedMeter.ProcessConnection_Flange = "P64R"
             End Select
 
-            Call TestProcessConnection(cCurrentlySpecifiedMeter, cMeterConfiguration)
+            Call TestProcessConnection(cCurrentlySpecifiedMeter, "")
 
             dvDataView = New DataView
             dvDataView.Table = dsgDataSetMeters.Tables.Item("M23_featurelist")

@@ -64,7 +64,7 @@ Module modCalculateInlineMeterSize
 
             'Add the M22 meter to the collection.
             '------------------------------------
-            colSizedMeters.Add(cMeter, Nothing, Nothing, Nothing)
+            colSizedMeters.Add(cMeter)
             cMeter = Nothing
 
         Next
