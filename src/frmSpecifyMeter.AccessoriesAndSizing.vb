@@ -118,7 +118,7 @@ Partial Public Class frmSpecifyMeter
         ' *** SPECIAL CONDITIONS ***
         ' If processTemps exceed 500 deg F, then we must remove the option for Fiberglass
         ' and only allow selection between PVDF and PTFE
-        If ConvertTemperatureTo("deg F", cApplication.cProcessCondMax) > 500 Then
+        If ConvertTemperatureTo("deg F", cApplication.cProcessCondMax) > StandardTemperatureLimit Then
             ' need to default to PVDF
             Me.cboM23ProcessTemperature.Text = Me.cboM23ProcessTemperature.Items(1)
         End If

@@ -324,7 +324,7 @@ Partial Public Class frmSpecifyMeter
         txtM22ProcessTemperature.Text = dv(foundRow).Item("ordercode")
         ' Above 500 deg F maximum process temperature, the selection is moved to item 1 whatever
         ' the user picked. The code text box was filled from the earlier selection.
-        If ConvertTemperatureTo("deg F", cApplication.cProcessCondMax) > 500 Then
+        If ConvertTemperatureTo("deg F", cApplication.cProcessCondMax) > StandardTemperatureLimit Then
             cboM22ProcessTemperature.Text = cboM22ProcessTemperature.Items(1)
         End If
         dv.Dispose()

@@ -201,22 +201,22 @@ Partial Public Class frmSpecifyMeter
             Case "0"
                 cboM22Flange.Text = cboM22Flange.Items.Item(0)
 
-            Case "150"
+            Case ANSI_150
                 cboM22Flange.Text = cboM22Flange.Items.Item(1 - FlangeIndex)
 
-            Case "300"
+            Case ANSI_300
                 cboM22Flange.Text = cboM22Flange.Items.Item(2 - FlangeIndex)
 
-            Case "600"
+            Case ANSI_600
                 cboM22Flange.Text = cboM22Flange.Items.Item(3 - FlangeIndex)
 
-            Case "16"
+            Case DN_PN16
                 cboM22Flange.Text = cboM22Flange.Items.Item(4 - FlangeIndex)
 
-            Case "40"
+            Case DN_PN40
                 cboM22Flange.Text = cboM22Flange.Items.Item(5 - FlangeIndex)
 
-            Case "64"
+            Case DN_PN64
                 cboM22Flange.Text = cboM22Flange.Items.Item(6 - FlangeIndex)
 
         End Select

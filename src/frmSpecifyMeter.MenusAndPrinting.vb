@@ -674,17 +674,17 @@ Partial Class frmSpecifyMeter
         If (iIndex > 0) Then
             Select Case iIndex
                 Case 1
-                    cCurrentlySpecifiedMeter.ProcessConnection_Flange = "150"
+                    cCurrentlySpecifiedMeter.ProcessConnection_Flange = ANSI_150
                 Case 2
-                    cCurrentlySpecifiedMeter.ProcessConnection_Flange = "300"
+                    cCurrentlySpecifiedMeter.ProcessConnection_Flange = ANSI_300
                 Case 3
-                    cCurrentlySpecifiedMeter.ProcessConnection_Flange = "600"
+                    cCurrentlySpecifiedMeter.ProcessConnection_Flange = ANSI_600
                 Case 4
-                    cCurrentlySpecifiedMeter.ProcessConnection_Flange = "16"
+                    cCurrentlySpecifiedMeter.ProcessConnection_Flange = DN_PN16
                 Case 5
-                    cCurrentlySpecifiedMeter.ProcessConnection_Flange = "40"
+                    cCurrentlySpecifiedMeter.ProcessConnection_Flange = DN_PN40
                 Case 6
-                    cCurrentlySpecifiedMeter.ProcessConnection_Flange = "64"
+                    cCurrentlySpecifiedMeter.ProcessConnection_Flange = DN_PN64
             End Select
             Call TestProcessConnection(cCurrentlySpecifiedMeter, "")
             Call SetupMeterFlange()

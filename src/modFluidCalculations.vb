@@ -44,10 +44,10 @@ Module modFluidCalculations
         dblVelocity = ConvertVelocityTo("ft/sec", SensorHead)
         ' Any fluid type other than these three is checked as gas.
         If cApplication.ApplicationFluidType = "Liquid" Or cApplication.ApplicationFluidType = "Water" Or cApplication.ApplicationFluidType = "Other Liquid" Then
-            If dblVelocity > 30 Then
+            If dblVelocity > LiquidMaximumVelocity Then
                 strError = "Velocity High"
                 cMeters.ApplicationSuitability = False
-            ElseIf dblVelocity < 1 Then
+            ElseIf dblVelocity < LiquidMinimumVelocity Then
                 strError = "Velocity Low"
                 cMeters.ApplicationSuitability = False
             End If
@@ -60,7 +60,7 @@ Module modFluidCalculations
                 ' Uses density at minimum conditions. At 0.1 lb/ft³ the velocity must reach about
                 ' 15.8 ft/s.
                 dblMomentum = (dblVelocity ^ 2) * ConvertDensityTo("lb/ft^3", cApplication.cProcessCondMin)
-                If dblMomentum < 25 Then
+                If dblMomentum < GasMinimumMomentum Then
                     strError = "Velocity Low"
                     cMeters.ApplicationSuitability = False
                 End If

@@ -26,9 +26,9 @@ Module modSizing
     ''' 250 at bores up to 0.958 in and 175 at bores up to 0.547 in, and a momentum at the minimum
     ''' condition's density (lb/ft^3 x (ft/sec)^2) of at least 25.
     ''' </summary>
-    Private Const LiquidMinimumVelocity As Double = 1.0
-    Private Const LiquidMaximumVelocity As Double = 30.0
-    Private Const GasMinimumMomentum As Double = 25.0
+    Public Const LiquidMinimumVelocity As Double = 1.0
+    Public Const LiquidMaximumVelocity As Double = 30.0
+    Public Const GasMinimumMomentum As Double = 25.0
 
     ''' <summary>
     ''' lb/ft^3 x (ft/sec)^2 to psi: divided by 32.174 (lb ft/sec^2 per lbf) and 144 (in^2 per ft^2).

@@ -9,7 +9,7 @@ Module modValidation
     ''' Above this maximum temperature (deg F) the process temperature choice must be the second
     ''' item in code order, as the process temperature handlers force.
     ''' </summary>
-    Private Const StandardTemperatureLimit As Double = 500.0
+    Public Const StandardTemperatureLimit As Double = 500.0
     ''' <summary>
     ''' The pressure transducer ranges (psi-A) of items 1 to 4 in code order; item 5 covers the
     ''' rest and item 0 is no transducer.
