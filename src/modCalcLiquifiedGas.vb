@@ -36,7 +36,7 @@ Module modCalcLiquifiedGas
 
 #Region "Public Calculations for LiquifiedGas"
 
-#Region "Updating Fluid Conditions (Viscosity) / Done"
+#Region "Updating Fluid Conditions (Viscosity)"
     ''' <summary>
     ''' Updating the viscosity for a Fluid selected
     ''' </summary>
@@ -48,7 +48,7 @@ Module modCalcLiquifiedGas
 #End Region
 
 
-#Region "Updating Fluid Conditions (Density) / Done"
+#Region "Updating Fluid Conditions (Density)"
     ''' <summary>
     ''' Calculating and updating density for Liquified Gas
     ''' </summary>

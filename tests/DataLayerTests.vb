@@ -1,5 +1,5 @@
 ''' <summary>
-''' The first commit's modules run on the program's databases, units and stand-ins.
+''' The fluid, sizing, unit and database modules run on the program's databases, units and stand-ins.
 ''' </summary>
 Public Class DataLayerTests
 
