@@ -201,8 +201,8 @@ Partial Public Class frmSpecifyMeter
         Me.btnRemoveItem = New Button
         Me.btnDecrement = New Button
         Me.btnIncrement = New Button
-        Me.tbWarnings = New TabPage
-        Me.tbNotes = New TabPage
+        Me.tpWarnings = New TabPage
+        Me.tpNotes = New TabPage
         Me.txtSpecifiedMeterWarnings = New TextBox
         Me.OleDbDaInline = New OleDbDataAdapter
         Me.OleDbSelectCommand4 = New OleDbCommand
@@ -299,8 +299,8 @@ Partial Public Class frmSpecifyMeter
         Me.GroupBox3.SuspendLayout()
         Me.GroupBox4.SuspendLayout()
         Me.tpSizing.SuspendLayout()
-        Me.tbWarnings.SuspendLayout()
-        Me.tbNotes.SuspendLayout()
+        Me.tpWarnings.SuspendLayout()
+        Me.tpNotes.SuspendLayout()
         Me.gbNotes.SuspendLayout()
         CType(Me.dgvSelectedMeter, System.ComponentModel.ISupportInitialize).BeginInit()
         CType(Me.dgAvailableAccessories, System.ComponentModel.ISupportInitialize).BeginInit()
@@ -319,7 +319,7 @@ Partial Public Class frmSpecifyMeter
         Me.lblModelCode.Text = "Model Code: "
         'TabControl1
         Me.TabControl1.Controls.AddRange(New Control() {Me.tpModelCode, Me.tpAccessories, Me.tpSizing, _
-            Me.tbWarnings, Me.tbNotes})
+            Me.tpWarnings, Me.tpNotes})
         Me.TabControl1.Location = New Point(8, 72)
         Me.TabControl1.Size = New Size(608, 444)
         Me.TabControl1.TabIndex = 0
@@ -717,9 +717,9 @@ Partial Public Class frmSpecifyMeter
         Me.dgvSelectedMeter.RowHeadersVisible = False
         Me.dgvSelectedMeter.Size = New Size(588, 406)
         Me.dgvSelectedMeter.TabIndex = 0
-        'tbWarnings
-        Me.tbWarnings.Controls.AddRange(New Control() {Me.txtSpecifiedMeterWarnings})
-        Me.tbWarnings.Text = "Warnings"
+        'tpWarnings
+        Me.tpWarnings.Controls.AddRange(New Control() {Me.txtSpecifiedMeterWarnings})
+        Me.tpWarnings.Text = "Warnings"
         'txtSpecifiedMeterWarnings
         Me.txtSpecifiedMeterWarnings.Location = New Point(6, 6)
         Me.txtSpecifiedMeterWarnings.Multiline = True
@@ -727,9 +727,9 @@ Partial Public Class frmSpecifyMeter
         Me.txtSpecifiedMeterWarnings.ScrollBars = ScrollBars.Vertical
         Me.txtSpecifiedMeterWarnings.Size = New Size(588, 406)
         Me.txtSpecifiedMeterWarnings.TabIndex = 0
-        'tbNotes
-        Me.tbNotes.Controls.AddRange(New Control() {Me.gbNotes})
-        Me.tbNotes.Text = "Notes"
+        'tpNotes
+        Me.tpNotes.Controls.AddRange(New Control() {Me.gbNotes})
+        Me.tpNotes.Text = "Notes"
         'gbNotes
         Me.gbNotes.Controls.AddRange(New Control() {Me.Label2, Me.txtSerialNumber, Me.txtSpecialNotes})
         Me.gbNotes.Location = New Point(6, 6)
@@ -1202,8 +1202,8 @@ Partial Public Class frmSpecifyMeter
         Me.GroupBox3.ResumeLayout(False)
         Me.GroupBox4.ResumeLayout(False)
         Me.tpSizing.ResumeLayout(False)
-        Me.tbWarnings.ResumeLayout(False)
-        Me.tbNotes.ResumeLayout(False)
+        Me.tpWarnings.ResumeLayout(False)
+        Me.tpNotes.ResumeLayout(False)
         Me.gbNotes.ResumeLayout(False)
         Me.ResumeLayout(False)
         Me.PerformLayout()
@@ -1406,8 +1406,8 @@ Partial Public Class frmSpecifyMeter
     Friend WithEvents btnRemoveItem As System.Windows.Forms.Button
     Friend WithEvents btnDecrement As System.Windows.Forms.Button
     Friend WithEvents btnIncrement As System.Windows.Forms.Button
-    Friend WithEvents tbWarnings As System.Windows.Forms.TabPage
-    Friend WithEvents tbNotes As System.Windows.Forms.TabPage
+    Friend WithEvents tpWarnings As System.Windows.Forms.TabPage
+    Friend WithEvents tpNotes As System.Windows.Forms.TabPage
     Friend WithEvents txtSpecifiedMeterWarnings As System.Windows.Forms.TextBox
     Friend WithEvents OleDbDaInline As System.Data.OleDb.OleDbDataAdapter
     Friend WithEvents OleDbSelectCommand4 As System.Data.OleDb.OleDbCommand

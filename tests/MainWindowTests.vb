@@ -399,7 +399,7 @@ Public Class MainWindowTests
         EnterWater()
         For Each sSize As String In New String() {"2-inch", "1.5-inch"}
             Specify(sSize, Sub(f)
-                f.TabControl1.SelectedTab = f.tbNotes
+                f.TabControl1.SelectedTab = f.tpNotes
                 f.txtSerialNumber.Focus()
                 f.txtSerialNumber.Text = "SN " & sSize
                 f.txtSpecialNotes.Focus()
@@ -623,7 +623,7 @@ Public Class MainWindowTests
                 Assert.Equal(": Help files are not currently available.", Answer(Sub() f.mnuSizingHelp.PerformClick(), Reply("OK"))(0))
                 Assert.Equal(": Help files are not currently available.", Answer(Sub() ClickToolBar(f.ToolBar1, 15), Reply("OK"))(0))
                 ' Cut, copy and paste act on the focused text box.
-                f.TabControl1.SelectedTab = f.tbNotes
+                f.TabControl1.SelectedTab = f.tpNotes
                 f.txtSpecialNotes.Focus()
                 Assert.True(f.mnuCut.Enabled And f.mnuCopy.Enabled And f.mnuPaste.Enabled)
                 f.txtSpecialNotes.Text = "hello world"
