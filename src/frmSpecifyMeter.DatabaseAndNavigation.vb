@@ -130,12 +130,12 @@ Partial Public Class frmSpecifyMeter
 				cCustomer.CompanyName = ""
 			End If
 			'populate the global pipe Data structure
-			cApplication.cPipeData.GetApplicationPipeInformation(OleDbConNewApps, OleDbDaNewApps, CInt(cApplication.ApplicationIndex))
+			cApplication.cPipeData.GetApplicationPipeInformation(OleDbConNewApps, OleDbDaNewApps, cApplication.ApplicationIndex)
 			'Populate the global process condition structure at min, normal, max
-			cApplication.cProcessCondMin.GetApplicationProcessParameters(OleDbConNewApps, OleDbDaNewApps, CInt(cApplication.ApplicationIndex), 1)
+			cApplication.cProcessCondMin.GetApplicationProcessParameters(OleDbConNewApps, OleDbDaNewApps, cApplication.ApplicationIndex, 1)
 			' The last argument picks the process record: 1 is minimum, 2 is normal, 3 is maximum.
-			cApplication.cProcessCondNom.GetApplicationProcessParameters(OleDbConNewApps, OleDbDaNewApps, CInt(cApplication.ApplicationIndex), 2)
-			cApplication.cProcessCondMax.GetApplicationProcessParameters(OleDbConNewApps, OleDbDaNewApps, CInt(cApplication.ApplicationIndex), 3)
+			cApplication.cProcessCondNom.GetApplicationProcessParameters(OleDbConNewApps, OleDbDaNewApps, cApplication.ApplicationIndex, 2)
+			cApplication.cProcessCondMax.GetApplicationProcessParameters(OleDbConNewApps, OleDbDaNewApps, cApplication.ApplicationIndex, 3)
 			
 			'grab other fluid information records
 			
