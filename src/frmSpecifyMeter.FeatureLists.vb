@@ -184,7 +184,6 @@ Partial Public Class frmSpecifyMeter
 
     Public Sub SetupMeterFlange()
         Dim FlangeIndex As Integer
-        Dim FlangeString As String
 
         ' NPT Flanges do not have a link to a size from the specification file (Ref. Drw 15949-00)
         ' Setting the default value for flange type based on class chosen, Table 5.1
@@ -194,8 +193,7 @@ Partial Public Class frmSpecifyMeter
         Else
             FlangeIndex = 0
         End If
-        FlangeString = cCurrentlySpecifiedMeter.ProcessConnection_Flange
-        Select Case FlangeString
+        Select Case cCurrentlySpecifiedMeter.ProcessConnection_Flange
             ' Class "0" always takes item 0, whatever the size. A value not listed leaves the
             ' flange selection unchanged.
             Case "0"

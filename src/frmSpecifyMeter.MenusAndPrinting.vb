@@ -193,14 +193,13 @@ Partial Class frmSpecifyMeter
         'Create an instance of a Printing Form class.
         '--------------------------------------------
         Dim fmPrintOut As New frmPrint
-        Dim ePrintResult As DialogResult
 
         'Start the printing process.
         '---------------------------
         Try
 
             fmPrintOut.PrintPreviewCustomerData(colSpecifiedMeters)
-            ePrintResult = fmPrintOut.PrintPreviewDialog1.ShowDialog
+            fmPrintOut.PrintPreviewDialog1.ShowDialog()
 
         Catch eError As Exception
 
