@@ -9,7 +9,8 @@ Public Class frmCustomer
 
     ''' <summary>
     ''' sCustomerIndex "0" readies a new customer (the caller then calls nextCustomer), "" shows the
-    ''' first stored customer, any other value the customer with that index.
+    ''' application's unstored customer or else the first stored customer, any other value the
+    ''' customer with that index.
     ''' </summary>
     Public Sub New(ByVal sCustomerIndex As String)
         MyBase.New()
@@ -22,9 +23,14 @@ Public Class frmCustomer
         txtFields = New TextBox() {txtCompanyName, txtContactName, txtAddress, txtCity, txtState, _
             txtPostalCode, txtCountry, txtPhone, txtFax, txtEmail}
 
-        'Read the customer asked for.
-        '----------------------------
-        If sCustomerIndex = "" Then
+        'Read the customer asked for. A customer opened from a .vta file that this database does
+        'not hold has no index: it is shown as the file has it, and Save adds it.
+        '----------------------------------------------------------------------------------------
+        If sCustomerIndex = "" And cCustomer.CustomerIndex = "" And cCustomer.CompanyName <> "" Then
+            For i As Integer = 0 To sFields.Length - 1
+                CallByName(cFormCustomer, sFields(i), CallType.Let, CallByName(cCustomer, sFields(i), CallType.Get))
+            Next
+        ElseIf sCustomerIndex = "" Then
             GetSpecifiedTableData(OleDbConNewApps, OleDbDaNewApps, "Customer", "ORDER BY CustomerIndex", _
                 "Customer", dsCustomers)
             If dsCustomers.Tables("Customer").Rows.Count > 0 Then

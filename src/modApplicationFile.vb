@@ -150,6 +150,14 @@ Module modApplicationFile
             End Select
         Next
 
+        'The indexes name rows of the database that wrote the file. Where this database holds another
+        'application or customer under them, or none, the application is stored as a new one and the
+        'customer is the one stored under its company name, or none.
+        '-----------------------------------------------------------------------------------------------
+        cApp.ApplicationIndex = CInt(Val(StoredIndex("Application", "ApplicationName", cApp.ApplicationIndex, _
+            cApp.ApplicationName, False)))
+        cCust.CustomerIndex = StoredIndex("Customer", "CompanyName", CInt(Val(cCust.CustomerIndex)), cCust.CompanyName, True)
+
         'Hand the application over.
         '--------------------------
         cApplication = cApp
@@ -158,6 +166,29 @@ Module modApplicationFile
         SetFluidValues(cApp.ApplicationFluidType, objFluidValues.ToArray())
 
     End Sub
+
+    ''' <summary>
+    ''' The index of the row of sTable in newapps.mdb that holds sName: the row at iIndex where it
+    ''' does, else with bAnyRow the first other; "" where none does.
+    ''' </summary>
+    Private Function StoredIndex(ByVal sTable As String, ByVal sNameColumn As String, ByVal iIndex As Integer, _
+            ByVal sName As String, ByVal bAnyRow As Boolean) As String
+
+        Dim oledbcnNewApps As New OleDb.OleDbConnection(My.Settings.newappsConnectionString)
+        Dim oledbdaNewApps As New OleDb.OleDbDataAdapter("", oledbcnNewApps)
+        Dim dsDataSet As New DataSet
+        Dim drRows() As DataRow
+
+        oledbdaNewApps.SelectCommand.Parameters.AddWithValue("", sName)
+        GetSpecifiedTableData(oledbcnNewApps, oledbdaNewApps, sTable, "WHERE " & sNameColumn & " = ? ORDER BY " & _
+            sTable & "Index", sTable, dsDataSet)
+        drRows = dsDataSet.Tables(sTable).Select(sTable & "Index = " & iIndex)
+        If drRows.Length = 0 And bAnyRow Then drRows = dsDataSet.Tables(sTable).Select()
+        StoredIndex = ""
+        If drRows.Length > 0 Then StoredIndex = CStr(drRows(0)(sTable & "Index"))
+        dsDataSet.Dispose()
+
+    End Function
 
     Private Sub WriteSection(ByRef swFile As IO.StreamWriter, ByVal sSection As String, ByVal objItem As Object, _
             ByVal sKeys() As String)

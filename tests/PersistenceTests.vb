@@ -166,8 +166,11 @@ Public Class PersistenceTests
     <Fact>
     Public Sub VtaFileIsReadBackAndAnyOtherFileIsRefused()
         Dim sFile As String = IO.Path.GetTempFileName()
+        Execute(sNewApps, "INSERT INTO Customer VALUES (511, 'Acme Gas', '', '', '', '', '', '', '', '', '')")
         SpecifyApplication()
+        cCustomer.CustomerIndex = "511"
         cCustomer.Email = "jo@acme.example"
+        StoreToDatabase()
         Dim cApp As clsApplicationInfo = cApplication
         Dim cCust As clsCustomer = cCustomer
         Dim colMeters As Collection = colSpecifiedMeters
@@ -178,6 +181,28 @@ Public Class PersistenceTests
         LoadApplicationData(sFile)
         AssertSameFields(cCust, cCustomer)
         AssertSameApplication(cApp, colMeters)
+
+        ' Where the file's indexes name another application, with one meter, and another customer,
+        ' the file's customer is shown and added, and its application stored as a row of its own.
+        Dim sWhere As String = "WHERE ApplicationIndex = " & cApp.ApplicationIndex
+        Execute(sNewApps, "UPDATE Application SET ApplicationName = 'Line X' " & sWhere)
+        Execute(sNewApps, "DELETE FROM SpecifiedMeters " & sWhere & " AND MeterIndex = 2")
+        Execute(sNewApps, "UPDATE Customer SET CompanyName = 'Other Works Inc' WHERE CustomerIndex = 511")
+        LoadApplicationData(sFile)
+        Answer(Sub() ShowCustomerInformation(1), Sub(frmWindow)
+            Dim frmCust As frmCustomer = CType(frmWindow, frmCustomer)
+            Assert.Equal("Acme Gas jo@acme.example", frmCust.txtCompanyName.Text & " " & frmCust.txtEmail.Text)
+            frmCust.btnSave.PerformClick()
+        End Sub)
+        StoreToDatabase()
+        Assert.Equal(1, Count("Application", sWhere & " AND ApplicationName = 'Line X'"))
+        Assert.Equal(1, Count("SpecifiedMeters", sWhere))
+        Assert.Equal(1, Count("Customer", "WHERE CustomerIndex = 511 AND CompanyName = 'Other Works Inc'"))
+        Assert.Equal(1, Count("Application", "WHERE ApplicationIndex = " & cApplication.ApplicationIndex & _
+            " AND CompanyName = 'Acme Gas' AND CustomerIndex = " & cCustomer.CustomerIndex))
+        Dim sAdded As String = cCustomer.CustomerIndex
+        LoadApplicationData(sFile)
+        Assert.Equal(sAdded, cCustomer.CustomerIndex)
 
         IO.File.WriteAllText(sFile, "[Application]" & vbCrLf & "ApplicationName=x")
         Assert.ThrowsAny(Of Exception)(Sub() LoadApplicationData(sFile))
